@@ -1,0 +1,15 @@
+Option Strict On
+Option Explicit On
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module ApplicationSettings
+
+        Friend ReadOnly Property DcSettings() As Global.VelviDor.Anteprima.My.MySettings
+            Get
+                Return Global.VelviDor.Anteprima.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
