@@ -1,0 +1,13 @@
+// The My.MyProject module whose Application (Info.Title) WI.InstallaAggiornamento reads; it was not among the files.
+namespace WindowsInstallerNet.My {
+    internal static class MyProject {
+        private static MyApplication _application;
+
+        internal static MyApplication Application {
+            get {
+                if (_application == null) _application = new MyApplication();
+                return _application;
+            }
+        }
+    }
+}
