@@ -229,7 +229,7 @@ Partial Public Class DocumentClient
 
                             Next
                         Else
-                            MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.err_Directory_Not_Found), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.dslcme_PercorsoInesistente), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                     Catch ex As Exception
                         ' Records added before the exception stay in the list, and the user combo

@@ -136,8 +136,8 @@ Public Class frmOpzioni
     Private Sub Localize()
         Me.Text = pDsLocalize.GetString(Me.Name)
 
-        pDsLocalize.SetButton(btnOk, DsLocalize.DsLocalizeCommonButton.ebtnOk)
-        pDsLocalize.SetButton(btnAnnulla, DsLocalize.DsLocalizeCommonButton.ebtnAnnulla)
+        pDsLocalize.SetButton(btnOk, DsLocalize.DsLocalizeCommonButton.dslcb_Ok)
+        pDsLocalize.SetButton(btnAnnulla, DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
     End Sub
 
     Private Sub LoadLayout()
@@ -163,9 +163,9 @@ Public Class frmOpzioni
             pgiGenerali.Expandable = False
             modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_Utente, Me.mSettingsPuriDaMostrare.Utente)
             modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EseguiConAvvioWindows, _
-                                           CType(If(Me.mSettingsPuriDaMostrare.EseguiConAvvioWindows, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                           CType(If(Me.mSettingsPuriDaMostrare.EseguiConAvvioWindows, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
             modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato, _
-                                           CType(If(Me.mSettingsPuriDaMostrare.AvvioIconizzato, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                           CType(If(Me.mSettingsPuriDaMostrare.AvvioIconizzato, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
 
             'Opzioni aggiornamenti
             If (My.ApplicationSettings.DcSettings.AttivaWebUpdate) Then
@@ -173,9 +173,9 @@ Public Class frmOpzioni
                 pgiAggiornamenti.Expandable = False
                 modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti, Me.mSettingsPuriDaMostrare.URLAggiornamenti)
                 modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti, _
-                                               CType(If(Me.mSettingsPuriDaMostrare.InstallaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                               CType(If(Me.mSettingsPuriDaMostrare.InstallaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
                 modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti, _
-                                               CType(If(Me.mSettingsPuriDaMostrare.NotificaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                               CType(If(Me.mSettingsPuriDaMostrare.NotificaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
             End If
 
             'Opzioni percorsi
@@ -207,11 +207,11 @@ Public Class frmOpzioni
 
             Dim pgiOpzioni As PropertyGridItem = modProperyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_Opzioni)
             modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InviaDocumento, _
-                                           CType(If(Me.mSettingsPuriDaMostrare.InviaDocumento, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                           CType(If(Me.mSettingsPuriDaMostrare.InviaDocumento, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
             modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EmulaFronteRetro, _
-                                           CType(If(Me.mSettingsPuriDaMostrare.EmulaFronteRetro, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                           CType(If(Me.mSettingsPuriDaMostrare.EmulaFronteRetro, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
             modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UsaCompressione, _
-                                           CType(If(Me.mSettingsPuriDaMostrare.UsaCompressione, DsLocalize.DsLocalizeCommonSiNo.ESiNoSi, DsLocalize.DsLocalizeCommonSiNo.ESiNoNo), DsLocalize.DsLocalizeCommonSiNo))
+                                           CType(If(Me.mSettingsPuriDaMostrare.UsaCompressione, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
 
             'populate the PropertyGrid with the information about the system
 
@@ -274,7 +274,7 @@ Public Class frmOpzioni
                 ' A path beginning with two backslashes is a network share and is always rejected
                 ' here, even if it exists. An empty value is accepted.
                 If newValue.Length >= 2 AndAlso newValue.ToString.Substring(0, 2) = "\\" Then
-                    MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.eerrPercorsoDiReteNonValido), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_PercorsoLocaleObbligatorio), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     returnValue = True
                 Else
                     Try
@@ -283,7 +283,7 @@ Public Class frmOpzioni
                         If My.Computer.FileSystem.GetDirectoryInfo(newValue).Exists Then
                             returnValue = False
                         Else
-                            MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.eerrPercorsoNonValido), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_PercorsoInesistente), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             returnValue = True
                         End If
                     Catch ex As Exception
@@ -299,7 +299,7 @@ Public Class frmOpzioni
                     ' is rejected.
                     Dim iValue As Integer = Convert.ToInt16(newValue)
                     If iValue < 30 Or iValue > 95 Then
-                        MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.eerrValoreCompresoTra, "30", "95"), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_ValoriFuoriIntervallo, "30", "95"), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         returnValue = True
                     End If
                 Catch ex As Exception

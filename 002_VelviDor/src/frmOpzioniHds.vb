@@ -65,8 +65,8 @@ Public Class frmOpzioniHds
 
     Private Sub Localize()
         Me.Text = pDsLocalize.GetString(Me.Name)
-        pDsLocalize.SetButton(btnOk, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dclcb_Ok)
-        pDsLocalize.SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dclcb_Cancell)
+        pDsLocalize.SetButton(btnOk, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Ok)
+        pDsLocalize.SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
     End Sub
 
     Private Sub LoadLayout()
@@ -152,7 +152,7 @@ Public Class frmOpzioniHds
                         ' rejects the value.
                         With My.Computer.FileSystem.GetDirectoryInfo(newValue)
                             If .Exists = False Then
-                                MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.deCartella_non_trovato), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.dslcme_PercorsoInesistente), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 Tornare = True
                             Else
                                 Tornare = False

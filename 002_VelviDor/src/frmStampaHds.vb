@@ -19,9 +19,9 @@ Public Class frmStampaHds
     End Sub
     Private Sub Localize()
         Me.Text = pDsLocalize.GetString(Me.Name)
-        pDsLocalize.SetButton(btnRipristina, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcbRipristina)
-        pDsLocalize.SetButton(btnOk, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcbOK)
-        pDsLocalize.SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcbCancel)
+        pDsLocalize.SetButton(btnRipristina, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Ripristina)
+        pDsLocalize.SetButton(btnOk, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Ok)
+        pDsLocalize.SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
     End Sub
     Private Enum enmDcPrintHdsPropertyCategories
         dcphpc_ProprietaDiStampa
@@ -59,11 +59,11 @@ Public Class frmStampaHds
     Public Enum enmDcPrintHdsDimensione
         <FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeBaseMessages.Default))> dcphd_Default = 0
 		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeBaseMessages.Auto))> dcphd_Automatico
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePaperKind.StandardPaperSize.A4))> dcphd_A4
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePaperKind.StandardPaperSize.A3))> dcphd_A3
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePaperKind.StandardPaperSize.A5))> dcphd_A5
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePaperKind.StandardPaperSize.B4))> dcphd_B4
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePaperKind.StandardPaperSize.B5))> dcphd_B5
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePageSize.dslps_A4))> dcphd_A4
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePageSize.dslps_A3))> dcphd_A3
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePageSize.dslps_A5))> dcphd_A5
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePageSize.dslps_B4))> dcphd_B4
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizePageSize.dslps_B5))> dcphd_B5
     End Enum
 	<System.ComponentModel.TypeConverter(GetType(FenroDor.Localize.LocalizedEnumConverter))> _
 	Public Enum enmDcPrintHdsOrientamento
@@ -100,11 +100,11 @@ Public Class frmStampaHds
 	<System.ComponentModel.TypeConverter(GetType(FenroDor.Localize.LocalizedEnumConverter))> _
 	Public Enum enmDcPrintHdsLingua
         dcphl_Default = 0
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.Italian))> dcphl_Italano
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.English))> dcphl_Inglese
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.French))> dcphl_Francese
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.German))> dcphl_Tedesco
-		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.Romanian))> dcphl_Rumeno
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.dsllp_Italano))> dcphl_Italano
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.dsllp_Inglese))> dcphl_Inglese
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.dsllp_Francese))> dcphl_Francese
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.dsllp_Tedesco))> dcphl_Tedesco
+		<FenroDor.Localize.LocalizedDescriptionAttribute(CInt(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren.dsllp_Rumeno))> dcphl_Rumeno
 	End Enum
 
 	Private Sub LoadLayout()

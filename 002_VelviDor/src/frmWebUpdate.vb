@@ -321,8 +321,8 @@ Public Class frmWebUpdate
     Public Sub Localize()
         With pDsLocalize
             lblInfo.Text = ""
-            .SetButton(btnDownload, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.Aggiorna)
-            .SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.Annulla)
+            .SetButton(btnDownload, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Download)
+            .SetButton(btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
             lblError.Text = String.Empty
         End With
     End Sub

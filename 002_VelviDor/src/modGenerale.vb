@@ -80,22 +80,22 @@ Module modGenerale
             ' CBool accepts "True"/"False" and numbers, where "0" is false and any other number is
             ' true. Empty or unreadable text goes to Catch and shows No.
             If CBool(strBoolean) Then
-                Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.Si)
+                Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si)
             End If
-            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.No)
+            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.dslcyn_No)
         Catch
-            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.No)
+            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo.dslcyn_No)
         End Try
     End Function
 
     Public Function BooleanUI(ByVal strBoolean As String, Optional ByVal lngIndexTrueStringResource As Long = 100, Optional ByVal lngIndexFalseStringResource As Long = 101) As String
         Try
             If CBool(strBoolean) Then
-                Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.[True])
+                Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.dslcb_Vero)
             End If
-            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.[False])
+            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.dslcb_Falso)
         Catch
-            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.[False])
+            Return pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonBoolean.dslcb_Falso)
         End Try
     End Function
 

@@ -229,7 +229,7 @@ Public Class DcMetaDrawPrint
                             .txtOggetto.Text = mDocumentName
                             If .ShowDialog = DialogResult.OK Then
                                 iPageSize = pDsLocalize.GetEnumValue(.cmbDimensionePagina.Text, GetType(DsLocalizePageSize))
-                                iOrientation = IIf(.rdb_Verticale.Checked, FenroDor.Localize.DsLocalize.DsLocalizePageOrientation.Portrait, FenroDor.Localize.DsLocalize.DsLocalizePageOrientation.Landscape)
+                                iOrientation = IIf(.rdb_Verticale.Checked, FenroDor.Localize.DsLocalize.DsLocalizePageOrientation.dslpo_Portrait, FenroDor.Localize.DsLocalize.DsLocalizePageOrientation.dslpo_Landscape)
                                 iTipoConversione = pDsLocalize.GetEnumValue(.cmbTipoConversione.Text, GetType(enmDcPdfTipoConversione))
                                 iCompressione = pDsLocalize.GetEnumValue(.cmbCompressione.Text, GetType(enmDcPdfCompressione))
                                 ' The text is converted implicitly. Non-numeric text raises an

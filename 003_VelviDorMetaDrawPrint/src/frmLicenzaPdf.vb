@@ -7,7 +7,7 @@ Public Class frmLicenzaPdf
     ''' </summary>
     Private Sub Localize()
 
-        Dim oLoc As FenroDor.Localize.DsLocalize = pDsLocalize()
+        Dim oLoc As FenroDor.Localize.DsLocalize = pDsLocalize
 
         ' The title is looked up by the form's Name, so renaming the form changes its key.
         Me.Text = oLoc.GetString(Me.Name)
@@ -16,8 +16,8 @@ Public Class frmLicenzaPdf
         oLoc.SetUI(Me.lbl_Licenza)
 
         ' Accept uses the common Ok entry, matching the OK dialog result it returns.
-        oLoc.SetButton(Me.btnAccetto, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.Ok)
-        oLoc.SetButton(Me.btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.Cancel)
+        oLoc.SetButton(Me.btnAccetto, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Ok)
+        oLoc.SetButton(Me.btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
 
         oLoc = Nothing
 

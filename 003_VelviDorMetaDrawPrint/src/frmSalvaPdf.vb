@@ -4,7 +4,7 @@ Public Class frmSalvaPdf
         With modGenerale.pDsLocalize
             Me.Text = .GetString(Me.Name)
             .SetButton(Me.btnOk, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Ok)
-            .SetButton(Me.btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Cancel)
+            .SetButton(Me.btnAnnulla, FenroDor.Localize.DsLocalize.DsLocalizeCommonButton.dslcb_Annulla)
 
             .SetUI(Me.lbl_DimensionePagina)
             .SetUI(Me.lbl_Larghezza)

@@ -44,6 +44,9 @@ Public Class DsLocalize
         dslcme_ErroreAperturaImmagine
         dslcme_FileInUso
         dslcme_ValoriFuoriIntervallo
+        dslcme_PercorsoInesistente
+        GENERIC_ERROR
+        strLocalize_Common_Error_SelectRecord
     End Enum
 
 #End Region
@@ -68,8 +71,34 @@ Public Class DsLocalize
         dslcmq_CreareIlPercorso
         dslcmq_ChiudereApplicazione
         dslcmq_InstallareAggiornamento
+        cqt_SicuroDiVolerChiudere
     End Enum
 
+#End Region
+
+#Region " DsLocalizeBaseMessages "
+    <TypeConverterAttribute(GetType(LocalizedEnumConverter))> _
+    Public Enum DsLocalizeBaseMessages
+        [Default]
+        Auto
+        Portrait
+        Landscape
+        None
+        ToPrint
+        Prestampata
+        Yes
+        No
+    End Enum
+#End Region
+
+#Region " DsLocalizeZoomModalita "
+    <TypeConverterAttribute(GetType(LocalizedEnumConverter))> _
+    Public Enum DsLocalizeZoomModalita
+        dslzm_Normal
+        dslzm_FitToWindow
+        dslzm_FitToWindowHorizzontal
+        dslzm_FitToWindowVertical
+    End Enum
 #End Region
 
 #Region " DsLocalizeLinguaBradaren "

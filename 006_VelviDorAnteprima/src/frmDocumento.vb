@@ -79,7 +79,7 @@ Public Class frmDocumento
                     End If
                 End With
             Catch
-                MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.lcerrCaricamento), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.dslcme_ErroreAperturaImmagine), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 With Me.MetaDrawPro
                     Me.NomeFile = String.Empty
                     .Clear()
