@@ -93,6 +93,8 @@ Public Class DcMetaDrawPrint
             ' of the PageUnit set above.
             .ExportWidth = e.Graphics.VisibleClipBounds.Width
             .ExportHeight = e.Graphics.VisibleClipBounds.Height
+            ' A print system that reports no clip (Mono with CUPS) gives the page size in pixels instead.
+            If .ExportWidth = 0 Then .ExportWidth = e.PageBounds.Width * e.Graphics.DpiX / 100 : .ExportHeight = e.PageBounds.Height * e.Graphics.DpiY / 100
 
             .ExportDC(e.Graphics)
 

@@ -105,3 +105,18 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.VelviDor.MetaDrawPrint.My.MySettings
+            Get
+                Return Global.VelviDor.MetaDrawPrint.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
