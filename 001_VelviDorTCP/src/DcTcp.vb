@@ -7,6 +7,7 @@ Imports FenroDor
 ''' acknowledged when its declared size is reached.
 ''' </summary>
 Public Class DcTcp
+    Implements IDisposable
     Public Event StatoConnessione(ByVal Connesso As Boolean, ByVal Errore As Boolean)
     ''' <summary>
     ''' Carries raw byte counts, not the kilobytes the properties return.
@@ -296,7 +297,7 @@ Public Class DcTcp
                                     RaiseEvent StatoConnessione(mTcp.Client.Connected, True)
                                     mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_Idle
                                 Case pDsComandiTCP.ServerToClient.Informa.NomeServer
-                                    Dim strTagValue As String = TagValore(arMessaggi(intCN))
+                                    mstrNomeServer = TagValore(arMessaggi(intCN))
 
                                 Case pDsComandiTCP.ServerToClient.Richieste.RichiestaInvioDocumento
                                     ' The Chiedo state covers the send; the Attendo state set
@@ -382,8 +383,10 @@ Public Class DcTcp
     Public Sub Connetti()
         ' A fresh TcpClient is created on every call, since a closed one cannot connect again.
         mTcp = New TcpClient()
+        IndirizzoRemoto = My.ApplicationSettings.DcSettings.IndirizzoRemoto
+        PortaRemota = My.ApplicationSettings.DcSettings.PortaRemota
         Try
-            Dim itmrAsyncConnect As IAsyncResult = mTcp.BeginConnect(My.ApplicationSettings.DcSettings.IndirizzoRemoto, My.ApplicationSettings.DcSettings.PortaRemota, AddressOf CallBackConnection, Nothing)
+            Dim itmrAsyncConnect As IAsyncResult = mTcp.BeginConnect(IndirizzoRemoto, PortaRemota, AddressOf CallBackConnection, Nothing)
             ' Blocks the caller for up to 5000 ms while the connect completes.
             If Not itmrAsyncConnect.AsyncWaitHandle.WaitOne(5000, False) Then
                 tmrPing.Enabled = False
@@ -411,6 +414,21 @@ Public Class DcTcp
         mTcp.Client.DisconnectAsync(eClient)
     End Function
 #End Region
+    ''' <summary>
+    ''' The server's name from ISC_NOMESERVER, and the address and port of the last Connetti.
+    ''' </summary>
+    Public ReadOnly Property NomeServer() As String
+        Get
+            Return mstrNomeServer
+        End Get
+    End Property
+    Private mstrNomeServer As String = String.Empty
+    Public Property IndirizzoRemoto() As String = String.Empty
+    Public Property PortaRemota() As Integer
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrPing.Dispose()
+        mTcp.Close()
+    End Sub
     Public Overloads ReadOnly Property Porta() As String
         Get
             Return TcpIPUTILs.RemoteAddressInfoFromTCPClient(mTcp).Port

@@ -18,12 +18,8 @@ Partial Public Class DocumentClient
 
     Private mDocumenti As New Collection
 
-    Private Property mSignalRManager As SignalRManager
-
     Private mListaServerCompleta As New List(Of String)
     Private mServerSelezionatoAttuale As String = String.Empty
-
-    Private Property mDcTcp As DcTcp
 
     ''' <summary>
     ''' Lista documenti in ricezione via HDS
@@ -280,7 +276,7 @@ Partial Public Class DocumentClient
 
         xrcAdjustAllColumns(xrpDocumenti)
 
-        Me.mFrmDocumentoInRicezione = New Anteprima.frmDocumento(Me.mMsPrintToPdf)
+        Me.mFrmDocumentoInRicezione = New Anteprima.frmDocumento(False)
 
 
         ' The keyed lookup throws if IdDocumento differs from the Id read from the header file, so
@@ -293,21 +289,21 @@ Partial Public Class DocumentClient
 
     End Sub
 
-    Private Sub FileVettorialeRicevuto(ByVal IdDocumento As String, ByVal ByteArray() As Byte)
+    Private Sub FileVettorialeRicevuto(ByVal IdDocumento As String, ByVal FilePagina As String)
 
         ' Il Form del Documento è stato chiuso dall'utente
         If Me.mFrmDocumentoInRicezione Is Nothing Then Return
 
-        Me.mFrmDocumentoInRicezione.NuovoFileVettoriale(ByteArray)
+        Me.mFrmDocumentoInRicezione.NuovoFileVettoriale(FilePagina)
 
     End Sub
 
-    Private Sub FilePaginaRicevuto(ByVal IdDocumento As String, ByVal ByteArray() As Byte)
+    Private Sub FilePaginaRicevuto(ByVal IdDocumento As String, ByVal FilePagina As String)
 
         ' Il Form del Documento è stato chiuso dall'utente
         If Me.mFrmDocumentoInRicezione Is Nothing Then Return
 
-        Me.mFrmDocumentoInRicezione.NuovoFilePagina(ByteArray)
+        Me.mFrmDocumentoInRicezione.NuovoFilePagina(FilePagina)
 
     End Sub
 

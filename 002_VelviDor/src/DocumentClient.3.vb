@@ -304,7 +304,7 @@ Partial Public Class DocumentClient
             ' Columns are cleared first, so calling this again does not append a second set.
             .Columns.DeleteAll()
             '
-            xrcAddColumn(xrpDocumenti, enmReportDocumentiColumnsID.rcid_IdDocumento, bvisible:=False)
+            xrcAddColumn(xrpDocumenti, enmReportDocumentiColumnsID.rcid_IdDocumento, blnVisible:=False)
             '
             xrcAddColumn(xrpDocumenti, enmReportDocumentiColumnsID.rcid_Descrizione)
             '
@@ -332,13 +332,12 @@ Partial Public Class DocumentClient
             .FocusSubItems = False
             .Columns.DeleteAll()
             '
-            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_File, bvisible:=False)
-            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_IdDocumento, bvisible:=False)
-            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Utente, bvisible:=False)
+            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_File, blnVisible:=False)
+            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_IdDocumento, blnVisible:=False)
+            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Utente, blnVisible:=False)
             '
             xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Descrizione)
-            ' The date column cannot be used for grouping.
-            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Data, ballowgrouping:=False, bcantidate:=False)
+            xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Data)
             '
             With xrcAddColumn(xrpFileHdsRemoti, enmReportFileHdsColumnsID.rcid_Sigla)
                 .Alignment = XtremeReportControl.XTPColumnAlignment.xtpAlignmentCenter

@@ -118,14 +118,14 @@ Partial Public Class DocumentClient
         Select Case cbc.Id
 
             ' Elenco dei file remoti
-            Case enmToolsID.tid_Elenco_VisualizzaDocumento
+            Case enmToolsID.tid_Strumenti_FenroDor_Documento_Visualizza
                 ' Assumes a focused row whose first item has a Tag; nothing here checks for it.
                 VisualizzaDocumento(xrpDocumenti.FocusedRow.Record.Item(0).Tag.ToString)
-            Case enmToolsID.tid_Elenco_StampaFileHds
+            Case enmToolsID.tid_Strumenti_FenroDor_Documento_StampaHds
                 StampaFileHds()
 
                 ' Select All
-            Case enmToolsID.tid_Select_Tutto
+            Case enmToolsID.tid_Elenco_SelezionaTutto
                 ' Tab index 0 is the documents list; any other tab means the remote HDS files.
                 ' Select all, delete and refresh all route the same way.
                 If xtcView.Item(xtcView.SelectedItem).Index = 0 Then
@@ -152,14 +152,14 @@ Partial Public Class DocumentClient
                 End If
 
                 ' Opzioni
-            Case enmToolsID.tid_Strumenti_Opzioni
+            Case enmToolsID.tid_VelviDor_Opzioni_Dc
                 If frmOpzioni.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' Settings are re-imported and the connection redone only when the dialog
                     ' returns OK.
-                    VelviDor.Settings.My.SettingsManager.ImportXmlSettings(My.ApplicationSettings.DcSettings)
+                    My.SettingsManager.ImportXmlSettings(My.ApplicationSettings.DcSettings)
                     ConnettiFenroDor()
                 End If
-            Case enmToolsID.tid_Strumenti_OpzioniGestioneHds
+            Case enmToolsID.tid_VelviDor_Opzioni_Hds
                 frmOpzioniHds.ShowDialog()
                 ' HDS paths are reloaded whatever the dialog returned.
                 CaricaPercorsiHds()
@@ -167,22 +167,22 @@ Partial Public Class DocumentClient
                 ' ListBox Eventi
                 ' ListBox Dettagli
                 ' Visualizza proprieta
-            Case enmToolsID.tid_View_Proprieta, enmToolsID.tid_View_Eventi, enmToolsID.tid_View_Output, enmToolsID.tid_View_ListaFileHds
+            Case enmToolsID.tid_Visualizza_Proprieta, enmToolsID.tid_Visualizza_Corpo, enmToolsID.tid_Visualizza_Script, enmToolsID.tid_Visualizza_WebUpdate
                 ' The command Id is used directly as the pane Id.
                 xdpMain.ShowPane(cbc.Id)
                 xdpMain.RecalcLayout()
 
                 ' Accoda
-            Case enmToolsID.tid_Strumenti_Hds_AccodaTaskElenco, enmToolsID.tid_Strumenti_Hds_CartellaMassivo    ' Cartella HDS massivo
+            Case enmToolsID.tid_VelviDor_Combo_Hds, enmToolsID.tid_VelviDor_Combo_Utente    ' Cartella HDS massivo
                 CaricaListaFileHds()
 
                 ' Connetti DsNet
-            Case enmToolsID.tid_ConnettiDsNet
+            Case enmToolsID.tid_VelviDor_Combo_DcNetServers
                 ConnettiDsNet()
 
-                ' esci
-            Case enmToolsID.tid_Exit
-                ' Exit only hides the form; it stays loaded.
+                ' Minimizza nella tray
+            Case enmToolsID.tid_Strumenti_VelviDor_MinimizzaInTray
+                ' Only hides the form; it stays loaded and the tray icon brings it back.
                 Me.Hide()
 
             Case enmToolsID.tid_ToolBar_Icone_Piccole
@@ -223,7 +223,7 @@ Partial Public Class DocumentClient
                 My.ApplicationSettings.DcSettings.UI_ShowTextBelowIcons = Not cbc.Checked
                 ApplyVisualTheme()
 
-            Case enmToolsID.tid_Client_AnnullaRicezione
+            Case enmToolsID.tid_Trasmissione_Annulla_Anteprima
                 ' This only marks the button checked; nothing in this handler unchecks it.
                 mcbcAnnullaRicezione.Checked = True
                 ' Annulla la ricezione
@@ -233,7 +233,6 @@ Partial Public Class DocumentClient
                 ' continues without being awaited.
                 mSignalRManager.AnnullaRicezioneDcumenti().Wait(250)
 
-            Case enmToolsID.tid_Strumenti_OpzioniWorkFlow
 
         End Select
         cbc = Nothing
@@ -271,13 +270,13 @@ Partial Public Class DocumentClient
         If e.item.Index = 0 Then
             xcbMain(2).Visible = True
             xrpDocumenti.Visible = True
-            ' The HDS list pane can be used only while the documents tab is active.
-            xdpMain.FindPane(enmToolsID.tid_ListBox_Hds).Enabled = XtremeDockingPane.DockingPaneEnableOptions.DockingPaneEnabled
+            ' The properties pane can be used only while the documents tab is active.
+            xdpMain.FindPane(enmToolsID.tid_Visualizza_Proprieta).Enabled = XtremeDockingPane.DockingPaneEnableOptions.DockingPaneEnabled
             SelectionChangedDocumenti()
         Else
             xcbMain(3).Visible = True
             xrpFileHdsRemoti.Visible = True
-            xdpMain.FindPane(enmToolsID.tid_ListBox_Hds).Enabled = XtremeDockingPane.DockingPaneEnableOptions.DockingPaneDisabled
+            xdpMain.FindPane(enmToolsID.tid_Visualizza_Proprieta).Enabled = XtremeDockingPane.DockingPaneEnableOptions.DockingPaneDisabled
             SelectionChangedFileHds()
         End If
     End Sub
@@ -456,7 +455,7 @@ Partial Public Class DocumentClient
             Dim cbcSel As XtremeCommandBars.CommandBarControl = CType(e.commandBar, XtremeCommandBars.CommandBar).SelectedControl
             If cbcSel Is Nothing Then Return
 
-            If cbcSel.Id = enmToolsID.tid_ConnettiDsNet Then
+            If cbcSel.Id = enmToolsID.tid_VelviDor_Combo_DcNetServers Then
 
                 Dim im = CType(cbcSel, XtremeCommandBars.CommandBarComboBox)
 

@@ -145,11 +145,10 @@ Partial Public Class DocumentClient
 
                 ' If IdDocumento is not a key of mDocumenti, the Collection lookup throws and the
                 ' Catch below logs it.
-                frmDoc = New Anteprima.frmDocumento(mMsPrintToPdf) With {
+                frmDoc = New Anteprima.frmDocumento(True) With {
                     .Documento = CType(mDocumenti.Item(IdDocumento), DsNetDocumenti.DsDocAnteprima)
                 }
                 frmDoc.Show()
-                frmDoc.CaricaDocumento()
             Else
                 mFrmDocumentoInRicezione.Show()
             End If

@@ -10,8 +10,8 @@ Partial Public Class DocumentClient
 #Region "Delegati"
 
     Public Delegate Sub UiAggiornamentoTraffico(ByVal ByteRicevuti As UInt32, ByVal ByteInviati As UInt32)
-    Public Delegate Sub UiFileVettorialeRicevuto(ByVal IdDocumento As String, ByVal ByteArray As Byte())
-    Public Delegate Sub UiFilePaginaRicevuto(ByVal IdDocumento As String, ByVal ByteArray As Byte())
+    Public Delegate Sub UiFileVettorialeRicevuto(ByVal IdDocumento As String, ByVal FilePagina As String)
+    Public Delegate Sub UiFilePaginaRicevuto(ByVal IdDocumento As String, ByVal FilePagina As String)
     Public Delegate Sub UiFineRicezioneDocumento(ByVal IdDocumento As String, ByVal DocumentoDuplicato As Boolean, ByVal DocumentoVuoto As Boolean)
     Public Delegate Sub UiFineRicezioneSignalrDocumento(ByVal PayloadFineDocumento As SignalR.Payloads.PayloadFineDocumento)
     Public Delegate Sub UiInizioRicezioneDocumento(ByVal IdDocumento As String, ByVal NomeFileIntestazione As String)
@@ -136,10 +136,10 @@ Partial Public Class DocumentClient
     ''' combo stays hidden when no server is loaded.
     ''' </summary>
     Private Async Sub CaricaHostFenroDorPreview()
-        Dim ldcCombo = CType(xcbMain(modCommandBar.enmWindowsID.wid_ToolBars).FindControl(XtremeCommandBars.XTPControlType.xtpControlComboBox,
+        Dim ldcCombo = CType(xcbMain(modCommandBar.enmCommandBars.ccb_Connetti).FindControl(XtremeCommandBars.XTPControlType.xtpControlComboBox,
                                                                                      modCommandBar.enmToolsID.tid_VelviDor_Combo_DcNetServers), XtremeCommandBars.CommandBarComboBox)
 
-        Dim cUrl As String = "http://10.99.99.116:5555/api/dcnet/get-sites"
+        Dim cUrl As String = My.ApplicationSettings.DcSettings.DsNetDiscoveryServerUrl.TrimEnd("/"c) & "/api/dcnet/get-sites"
 
         Try
             Using client As New HttpClient()
@@ -178,8 +178,8 @@ Partial Public Class DocumentClient
             Await DiscoveryService.InterrogaDiscovery()
         End If
 
-        Dim sbpConnectionTcp = xcbMain.StatusBar.FindPane(modCommandBar.enmStatusBarPaneId.sbp_VelviDorTcp)
-        Dim sbpConnectionSignalR = xcbMain.StatusBar.FindPane(modCommandBar.enmStatusBarPaneId.sbp_DcNetSignalR)
+        Dim sbpConnectionTcp = xcbMain.StatusBar.FindPane(modCommandBar.enmStatusBarPanesID.sbpid_Porta)
+        Dim sbpConnectionSignalR = xcbMain.StatusBar.FindPane(modCommandBar.enmStatusBarPanesID.sbpid_NomeServer)
 
         ' An empty preview server URL selects the direct TCP link. Any other value selects the
         ' hub.
@@ -239,6 +239,20 @@ Partial Public Class DocumentClient
             ' the hub.
             tmrConnection.Enabled = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The instant message from the hub, shown like the one that arrives over TCP.
+    ''' </summary>
+    Private Sub MostraMessaggioSegneteticoUI(ByVal Messaggio As String)
+        FenroDor.AlertPopup.AlertPopup.NewDcPopup.ShowDcPopup(Messaggio, pDsLocalize.GetUI("Ok"))
+    End Sub
+
+    ''' <summary>
+    ''' The hub refused the user (401): the user is told, as for a user the TCP server rejects.
+    ''' </summary>
+    Private Sub NotAuthorizedToLogon()
+        ShowBaloonTip(pDsLocalize.GetDescription(enmBaloonTips.bt_UtenteNonAccettato), ToolTipIcon.Error)
     End Sub
 
 End Class

@@ -262,7 +262,7 @@ Partial Public Class DocumentClient
 
                 ' The form gets the instance stored in mDocumenti, which may be an earlier one for
                 ' this DocId.
-                With New frmDocumento(mMsPrintToPdf) 'con il documento sul server non occorre inviare la password
+                With New frmDocumento(False) 'con il documento sul server non occorre inviare la password
                     .Documento = mDocumenti.Item(payloadInfoDocumento.DocId)
                     .InRicezione = True
                     .Show()
@@ -346,13 +346,13 @@ Partial Public Class DocumentClient
         BeginInvoke(New UiNotificaMessaggio(AddressOf NotificaMessaggio), Messaggio, Valore)
     End Sub
 
-    Private Sub mTCP_PaginaRicevuta(IdDocumento As String, NomeFilePagina As String, ByteArray As Byte()) Handles mDcTcp.PaginaRicevuta
+    Private Sub mTCP_PaginaRicevuta(IdDocumento As String, NomeFilePagina As String) Handles mDcTcp.PaginaRicevuta
         ' Only the last four characters decide the type, compared case-sensitively; other
         ' extensions are ignored.
         If Strings.Right(NomeFilePagina, 4) = ".vds" Then
-            FileVettorialeRicevuto(IdDocumento, ByteArray)
+            BeginInvoke(New UiFileVettorialeRicevuto(AddressOf FileVettorialeRicevuto), IdDocumento, NomeFilePagina)
         ElseIf Strings.Right(NomeFilePagina, 4) = ".dpg" Then
-            FilePaginaRicevuto(IdDocumento, ByteArray)
+            BeginInvoke(New UiFilePaginaRicevuto(AddressOf FilePaginaRicevuto), IdDocumento, NomeFilePagina)
         End If
     End Sub
 

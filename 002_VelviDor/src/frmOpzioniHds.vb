@@ -3,7 +3,7 @@ Imports VelviDor.modProperyGrid
 Imports System.Windows.Forms
 Public Class frmOpzioniHds
 
-    Private mSettingsPuriDaMostrare As Settings.My.MySettings
+    Private mSettingsPuriDaMostrare As My.MySettings
 
 
 #Region "Costanti"
@@ -46,7 +46,7 @@ Public Class frmOpzioniHds
             .RHdsPercorsoFileStampantiBradaren = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren).Value)
             .RHdsPercorso0 = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso0).Value)
             .RHdsPercorso1 = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1).Value)
-            Settings.My.SettingsManager.ExportXmlSettings(mSettingsPuriDaMostrare)
+            My.SettingsManager.ExportXmlSettings(mSettingsPuriDaMostrare)
         End With
 
     End Sub
@@ -70,8 +70,8 @@ Public Class frmOpzioniHds
     End Sub
 
     Private Sub LoadLayout()
-        mSettingsPuriDaMostrare = New Settings.My.MySettings
-        Settings.My.SettingsManager.ImportXmlSettings(mSettingsPuriDaMostrare)
+        mSettingsPuriDaMostrare = New My.MySettings
+        My.SettingsManager.ImportXmlSettings(mSettingsPuriDaMostrare)
         With AxPropertyGrid
             .VisualTheme = XTPPropertyGridVisualTheme.xtpGridThemeVisualStudio2010
             'Inizia Aggiornamento

@@ -2,9 +2,9 @@ Namespace My
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
     Friend Module ApplicationSettings
 
-        Friend ReadOnly Property DcSettings() As Global.VelviDor.TCP.My.MySettings
+        Friend ReadOnly Property DcSettings() As Global.VelviDor.My.MySettings
             Get
-                Return Global.VelviDor.TCP.My.MySettings.Default
+                Return Global.VelviDor.My.MySettings.Default
             End Get
         End Property
 

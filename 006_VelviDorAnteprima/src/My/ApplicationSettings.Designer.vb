@@ -6,9 +6,9 @@ Namespace My
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
     Friend Module ApplicationSettings
 
-        Friend ReadOnly Property DcSettings() As Global.VelviDor.Anteprima.My.MySettings
+        Friend ReadOnly Property DcSettings() As Global.VelviDor.My.MySettings
             Get
-                Return Global.VelviDor.Anteprima.My.MySettings.Default
+                Return Global.VelviDor.My.MySettings.Default
             End Get
         End Property
     End Module
