@@ -209,6 +209,8 @@ Partial Public Class DocumentClient
             If Me.mDcTcp.Connesso Then
                 Me.mDcTcp.Disconnetti()
             End If
+            ' Unhooks the handlers: the socket's last callbacks come when the window is gone.
+            Me.mDcTcp = Nothing
         End If
 
         ' Rimuovi handle da xProcessTray

@@ -160,7 +160,8 @@ Partial Public Class DocumentClient
                     ConnettiFenroDor()
                 End If
             Case enmToolsID.tid_VelviDor_Opzioni_Hds
-                frmOpzioniHds.ShowDialog()
+                ' On OK the HDS paths the dialog saved are read back, as after the Options dialog.
+                If frmOpzioniHds.ShowDialog() = Windows.Forms.DialogResult.OK Then My.SettingsManager.ImportXmlSettings(My.ApplicationSettings.DcSettings)
                 ' HDS paths are reloaded whatever the dialog returned.
                 CaricaPercorsiHds()
 
@@ -359,6 +360,7 @@ Partial Public Class DocumentClient
             .Records.DeleteAll()
             .Populate()
             mDocumenti.Clear()
+            mHdsRecords.Clear()
             Dim Dir As IO.DirectoryInfo = My.Computer.FileSystem.GetDirectoryInfo(My.ApplicationSettings.DcSettings.DirectoryDocumenti)
 
             Dim ini As DsNetFileIni.DsFileIni = New DsNetFileIni.DsFileIniClass
@@ -366,10 +368,10 @@ Partial Public Class DocumentClient
             For Each fileDsa In Dir.GetFiles("*.dsa")
                 Try
                     xrcrs = xrpDocumenti.Records
-                    xrcr = xrcAddRecord(xrcrs, Nothing)
                     id = ini.ReadIniString(fileDsa.FullName, "Proprieta", "Id")
                     descr = ini.ReadIniString(fileDsa.FullName, "Proprieta", "Descrizione")
                     data = ini.ReadIniDate(fileDsa.FullName, "Proprieta", "Data")
+                    xrcr = xrcAddRecord(xrcrs, Nothing)
 
                     ' The record Tag keeps the full path of the .dsa file.
                     xrcr.Tag = fileDsa.FullName

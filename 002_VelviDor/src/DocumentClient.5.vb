@@ -217,7 +217,7 @@ Partial Public Class DocumentClient
 
     Private Sub EliminaDocumenti()
         If xrcIsValidFocusedRow(xrpDocumenti) Then
-            If MessageBox.Show(pDsLocalize.GetString("str_EliminareDocumenti"), My.Application.Info.Title, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
+            If MessageBox.Show(pDsLocalize.GetString("str_EliminareDocumenti", xrpDocumenti.SelectedRows.Count.ToString, xrpDocumenti.SelectedRows.Count.ToString), My.Application.Info.Title, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
                 With xrpDocumenti.SelectedRows
                     ' Rows are removed inside this loop, so it runs backwards to keep the lower
                     ' indexes valid after each RemoveAt.

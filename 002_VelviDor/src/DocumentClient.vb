@@ -80,13 +80,13 @@ Partial Public Class DocumentClient
 
     Private Sub mSignalRManager_PaginaRicevuta(sender As Object, payloadInfoFile As PayloadInfoFile) Handles mSignalRManager.PaginaRicevuta
         Try
-            ' Runs on the thread that raised the event. A page for a document with no open form is
-            ' dropped without logging.
+            ' The page is handed to the form on its thread (Invoke, so pages keep their order). A page
+            ' for a document with no open form is dropped without logging.
             Dim Doc As frmDocumento = TrovaFormDocumento(payloadInfoFile.DocId)
             If Doc IsNot Nothing Then
                 Dim VdsFileInizio = PercorsoInDirectoryDocumenti(payloadInfoFile.DocId, payloadInfoFile.NomeFile)
                 If VdsFileInizio IsNot Nothing Then
-                    Doc.NuovoFileVettoriale(VdsFileInizio)
+                    Invoke(New Action(Sub() Doc.NuovoFileVettoriale(VdsFileInizio)))
                 Else
                     pDsLog.EventoLog("mSignalRManager_PaginaRicevuta> Percorso pagina esterno alla directory documenti", FenroDor.Log.enmTipoEvento.Warning)
                 End If
@@ -103,8 +103,10 @@ Partial Public Class DocumentClient
             ' Commands are matched exactly; unknown ones are ignored.
             Select Case NotificaCommand
                 Case "%$ISC_DOCUMENTOSELEZIONATO="
-                    msbpMessaggi.Text = pDsLocalize.GetDescription(modCommandBar.enmStatusBarMessagesID.sbmid_DocumentoInElaborazione, PayloadRaw.Data.ToString)
-                    ShowBaloonTip(pDsLocalize.GetDescription(enmBaloonTips.bt_DocumentoInElaborazione, PayloadRaw.Data.ToString), ToolTipIcon.Info)
+                    BeginInvoke(New Action(Sub()
+                                               msbpMessaggi.Text = pDsLocalize.GetDescription(modCommandBar.enmStatusBarMessagesID.sbmid_DocumentoInElaborazione, PayloadRaw.Data.ToString)
+                                               ShowBaloonTip(pDsLocalize.GetDescription(enmBaloonTips.bt_DocumentoInElaborazione, PayloadRaw.Data.ToString), ToolTipIcon.Info)
+                                           End Sub))
                 Case "%$ISC_UTENTEACCETTATO"
                     ' The same JSON is read again as the full welcome payload.
                     Dim payloadWelcome As PayloadWelcome = JsonConvert.DeserializeObject(Of PayloadWelcome)(jsonPayload)
@@ -357,7 +359,7 @@ Partial Public Class DocumentClient
     End Sub
 
     Private Sub mTCP_StatoConnessione(Connesso As Boolean, Errore As Boolean) Handles mDcTcp.StatoConnessione
-        BeginInvoke(New UiStatoConnessione(AddressOf StatoConnessione), Connesso, mDcTcp.NomeServer, mDcTcp.Porta, Errore)
+        BeginInvoke(New UiStatoConnessione(AddressOf StatoConnessione), Connesso, mDcTcp.NomeServer, If(Connesso, mDcTcp.Porta, String.Empty), Errore)
 
         ' The route is confirmed only on connection; the address and port are read from the live
         ' socket.

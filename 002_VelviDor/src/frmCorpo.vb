@@ -27,26 +27,26 @@ Public Class frmCorpo
                     Dim strTmp As String
                     strTmp = Proprieta.FileCorpo.ReadStream(1048576)
                     With Proprieta.CatalogoSorgente
-                        strTmp = strTmp.Replace(.StrChrGrassettoOn, "[%$#!On][%$GR1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrGrassettoOff, "[%$#!On][%$GR0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCompressoOn, "[%$#!On][%$CM1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCompressoOff, "[%$#!On][%$CM0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrDoppiaAltezzaOn, "[%$#!On][%$DA1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrDoppiaAltezzaOff, "[%$#!On][%$DA0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrRipassaOn, "[%$#!On][%$DP1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrRipassaOff, "[%$#!On][%$DP0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrDodicesimiOn, "[%$#!On][%$DO1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrDodicesimiOff, "[%$#!On][%$DO0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrLetterQualityOn, "[%$#!On][%$LQ1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrLetterQualityOff, "[%$#!On][%$LQ0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrSottolineatoOn, "[%$#!On][%$ST1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrSottolineatoOff, "[%$#!On][%$ST0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomAOn, "[%$#!On][%$IT1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomAOff, "[%$#!On][%$IT0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomBOn, "[%$#!On][%$BR1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomBOff, "[%$#!On][%$BR0][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomCOn, "[%$#!On][%$QU1][%$#!Off]")
-                        strTmp = strTmp.Replace(.StrChrCustomCOff, "[%$#!On][%$QU0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrGrassettoOn, "[%$#!On][%$GR1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrGrassettoOff, "[%$#!On][%$GR0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCompressoOn, "[%$#!On][%$CM1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCompressoOff, "[%$#!On][%$CM0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrDoppiaAltezzaOn, "[%$#!On][%$DA1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrDoppiaAltezzaOff, "[%$#!On][%$DA0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrRipassaOn, "[%$#!On][%$DP1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrRipassaOff, "[%$#!On][%$DP0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrDodicesimiOn, "[%$#!On][%$DO1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrDodicesimiOff, "[%$#!On][%$DO0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrLetterQualityOn, "[%$#!On][%$LQ1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrLetterQualityOff, "[%$#!On][%$LQ0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrSottolineatoOn, "[%$#!On][%$ST1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrSottolineatoOff, "[%$#!On][%$ST0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomAOn, "[%$#!On][%$IT1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomAOff, "[%$#!On][%$IT0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomBOn, "[%$#!On][%$BR1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomBOff, "[%$#!On][%$BR0][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomCOn, "[%$#!On][%$QU1][%$#!Off]")
+                        strTmp = Sostituisci(strTmp, .StrChrCustomCOff, "[%$#!On][%$QU0][%$#!Off]")
                         strTmp = strTmp.Replace("[%#FENRODOR", "[%$#!On][%#FENRODOR")
                         ' Runs after the code replacements, whose markers end in "1]", "0]" or
                         ' "f]" and never "%]", so only "%]" from the body text is matched.
@@ -75,8 +75,14 @@ Public Class frmCorpo
         End If
     End Sub
 
+    ' A printer code the source catalogue leaves empty has nothing to mark.
+    Private Shared Function Sostituisci(ByVal strTesto As String, ByVal strCodice As String, ByVal strMarcatore As String) As String
+        Return If(String.IsNullOrEmpty(strCodice), strTesto, strTesto.Replace(strCodice, strMarcatore))
+    End Function
+
     Public Sub PulisciCorpo()
         rtbCorpo.Clear()
+        mstrUltimoIdDocumento = String.Empty
         AggiornaStatusBar()
     End Sub
 

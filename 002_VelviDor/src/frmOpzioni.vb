@@ -66,11 +66,14 @@ Public Class frmOpzioni
                                                                     GetType(DsLocalize.DsLocalizeCommonSiNo)))
             .AvvioIconizzato = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato).Value.ToString(), _
                                                               GetType(DsLocalize.DsLocalizeCommonSiNo)))
-            .URLAggiornamenti = modGenerale.NormalizzaURL(CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti).Value))
-            .InstallaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti).Value.ToString(), _
-                                                                    GetType(DsLocalize.DsLocalizeCommonSiNo)))
-            .NotificaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti).Value.ToString(), _
-                                                                    GetType(DsLocalize.DsLocalizeCommonSiNo)))
+            ' The update items are in the grid only with web update on (see LoadLayout).
+            If My.ApplicationSettings.DcSettings.AttivaWebUpdate Then
+                .URLAggiornamenti = modGenerale.NormalizzaURL(CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti).Value))
+                .InstallaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti).Value.ToString(), _
+                                                                        GetType(DsLocalize.DsLocalizeCommonSiNo)))
+                .NotificaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti).Value.ToString(), _
+                                                                        GetType(DsLocalize.DsLocalizeCommonSiNo)))
+            End If
             .PercorsoLavoro = modGenerale.NormalizzaPercorso(CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PercorsoLavoro).Value))
             .FinestraDocumentoZoomModalita = CShort(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_ZoomModalita).Value.ToString(), _
                                                                              GetType(DsLocalize.DsLocalizeZoomModalita)))
@@ -104,9 +107,9 @@ Public Class frmOpzioni
             ' saved even if the registry update then fails.
             My.SettingsManager.ExportXmlSettings(Me.mSettingsPuriDaMostrare)
 
-            ' The HKCU Run key is opened writable. Autostart is a value named after the
+            ' The HKCU Run key is opened writable (created where it is missing). Autostart is a value named after the
             ' application title, holding the executable path.
-            Dim mKeyParent As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+            Dim mKeyParent As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
             If .EseguiConAvvioWindows Then
                 mKeyParent.SetValue(My.Application.Info.Title, System.Windows.Forms.Application.ExecutablePath)
             Else
@@ -219,8 +222,6 @@ Public Class frmOpzioni
             Dim PgcSistema As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Sistema)
             ' The format gives days, hours, minutes and seconds with literal suffixes. For
             ' example, an uptime of 1.02:03:04 shows as "1g 2h 3m 4s".
-            modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UpTime, _
-                                                            ts.ToString("d'g 'h'h 'm'm 's's'")).ReadOnly = True
             Dim PropUpTimeExt As PropertyGridItem = modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UpTime, _
                                                                                      ts.ToString("d'g 'h'h 'm'm 's's'"))
             PropUpTimeExt.ReadOnly = True

@@ -117,7 +117,7 @@ Public Class frmOpzioniHds
             Case enmDcOptionHdsPropertyProperties.dcohpp_Percorso0, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren
                 With New FolderBrowserDialog
                     .Description = .Description
-                    .SelectedPath = .ToString
+                    .SelectedPath = Convert.ToString(e.button.Item.Value)
                     .ShowNewFolderButton = True
                     .RootFolder = Environment.SpecialFolder.Desktop
 

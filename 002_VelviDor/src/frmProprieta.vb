@@ -297,10 +297,7 @@ Public Class frmProprieta
               End With
             End With
 
-            With .Item(21)
-
-              With .Childs
-                xpgiCatalogoOrigine = .Item(1)
+            xpgiCatalogoOrigine = .Item(21)
 
                 With xpgiCatalogoOrigine
                   With .Childs
@@ -322,22 +319,19 @@ Public Class frmProprieta
                     xpgiDisattivazione = .Item(2)
 
                     With xpgiDisattivazione.Childs
-                      .Item(1).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscGrassettoOn").InnerText
-                      .Item(2).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCompressoOn").InnerText
-                      .Item(3).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscDoppiaAltezzaOn").InnerText
-                      .Item(4).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscRipassaOn").InnerText
-                      .Item(5).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscDodicesimiOn").InnerText
-                      .Item(6).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscLetterQualityOn").InnerText
-                      .Item(7).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscSottolineatoOn").InnerText
-                      .Item(8).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomAOn").InnerText
-                      .Item(9).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomBOn").InnerText
-                      .Item(10).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomCOn").InnerText
+                      .Item(1).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscGrassettoOff").InnerText
+                      .Item(2).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCompressoOff").InnerText
+                      .Item(3).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscDoppiaAltezzaOff").InnerText
+                      .Item(4).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscRipassaOff").InnerText
+                      .Item(5).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscDodicesimiOff").InnerText
+                      .Item(6).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscLetterQualityOff").InnerText
+                      .Item(7).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscSottolineatoOff").InnerText
+                      .Item(8).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomAOff").InnerText
+                      .Item(9).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomBOff").InnerText
+                      .Item(10).Value = xmlElementProprieta.SelectSingleNode("CatalogoSorgente").SelectSingleNode("StrAscCustomCOff").InnerText
                     End With
                   End With
                 End With
-
-              End With
-            End With
           End With
 
         End With

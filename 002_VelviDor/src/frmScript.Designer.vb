@@ -23,7 +23,7 @@ Partial Class frmScript
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.wbScript = New System.Windows.Forms.WebBrowser()
+        Me.wbScript = New MSHTML.WebBrowser()
         Me.tmrAggiorna = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
         '
@@ -54,6 +54,6 @@ Partial Class frmScript
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents wbScript As System.Windows.Forms.WebBrowser
+    Friend WithEvents wbScript As MSHTML.WebBrowser
     Friend WithEvents tmrAggiorna As System.Windows.Forms.Timer
 End Class

@@ -42,6 +42,7 @@ Public Class frmScript
 
     Public Sub PulisciScript()
         wbScript.DocumentText = "<html></html>"
+        mstrUltimoIdDocumento = String.Empty
     End Sub
 
     Private Sub tmrAggiorna_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrAggiorna.Tick

@@ -275,10 +275,9 @@ Public Class frmStampaHds
                     mstrStampanteDocumento = String.Empty
                 End If
                 AggiungiListaStampanti(mstrStampanteDocumento, Val(m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Numero", "")).ToString("000"))
-                ' The printer item's Value is the list position plus one, so bln is True only when
-                ' an entry after the first one is selected. For example, Value 1 gives 0, which
-                ' makes bln False.
-                bln = (Integer.Parse(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value.ToString()) - 1) > 0
+                ' The printer item's Value is the list position plus one, so bln is True when an
+                ' entry of the list is selected.
+                bln = (Integer.Parse(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value.ToString()) - 1) >= 0
                 'Aggiungo il vassoio di stampa
                 If blnAlimentazioneUguali = False AndAlso bln <> False Then
                     Dim strAlimentazione As String = m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Alimentazione", "")
@@ -401,12 +400,59 @@ Public Class frmStampaHds
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim lngLanguge As Integer
         Dim intI As Integer
-        lngLanguge = CInt(pDsLocalize.GetEnumValue(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Lingua).Value.ToString(), GetType(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradaren)))
+        ' The Default member (0) and the "strPredefinito" entry leave each sheet its own value; the
+        ' others are written the way LoadLayout reads them (enum members shifted back by one).
+        lngLanguge = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Lingua, GetType(enmDcPrintHdsLingua)) - 1
+        Dim intDimensione As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Dimensione, GetType(enmDcPrintHdsDimensione))
+        Dim intOrientamento As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Orientamento, GetType(enmDcPrintHdsOrientamento))
+        Dim intIntestazione As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Intestazione, GetType(enmDcPrintHdsIntestazione))
+        Dim intFronteRetro As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_FronteRetro, GetType(enmDcPrintHdsFronteRetro))
+        Dim intPinzatura As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Pinzatura, GetType(enmDcPrintHdsComboYesNo))
+        Dim intOttimizza As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_OttimizzaPagina, GetType(enmDcPrintHdsComboYesNo))
+        Dim intStampante, intCopie As Integer
+        Integer.TryParse(Convert.ToString(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value), intStampante)
+        Integer.TryParse(Convert.ToString(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Copie).Value), intCopie)
+        Dim strVassoio As String = Convert.ToString(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Vassoio).Value)
+        Dim m_DsFileIni As New DsNetFileIni.DsFileIniClass
 
-        For intI = 1 To mstrFilesHds.Length - 1
+        For intI = 0 To mstrFilesHds.Length - 1
             Dim strFileIni As String = mstrFilesHds(intI)
+            ' Group rows leave no sheet.
+            If strFileIni Is Nothing Then Continue For
+            With m_DsFileIni
+                If intStampante > 0 AndAlso intStampante <= mstrStampanti.GetUpperBound(1) + 1 Then
+                    .WriteIniString(strFileIni, "Stampa", "Stampante", mstrStampanti(1, intStampante - 1))
+                    .WriteIniString(strFileIni, "Stampa", "Numero", mstrStampanti(0, intStampante - 1))
+                    If strVassoio <> String.Empty Then .WriteIniString(strFileIni, "Stampa", "Alimentazione", strVassoio)
+                End If
+                If intDimensione > 0 Then .WriteIniString(strFileIni, "Stampa", "Dimensione", (intDimensione - 1).ToString)
+                If intOrientamento > 0 Then .WriteIniString(strFileIni, "Stampa", "Orientamento", (intOrientamento - 1).ToString)
+                If intFronteRetro > 0 Then .WriteIniString(strFileIni, "Stampa", "FronteRetro", intFronteRetro.ToString)
+                If intPinzatura > 0 Then .WriteIniString(strFileIni, "Stampa", "Pinzatura", If(intPinzatura = enmDcPrintHdsComboYesNo.dcphcyn_Si, "1", "0"))
+                If intCopie > 0 Then .WriteIniString(strFileIni, "Stampa", "Copie", intCopie.ToString)
+                If intIntestazione > 0 Then .WriteIniString(strFileIni, "Proprieta", "TipoIntestazione", (intIntestazione - 1).ToString)
+                If intOttimizza > 0 Then .WriteIniString(strFileIni, "Proprieta", "OttimizzaFoglio", If(intOttimizza = enmDcPrintHdsComboYesNo.dcphcyn_Si, "1", "0"))
+                If lngLanguge >= 0 Then .WriteIniString(strFileIni, "Proprieta", "Lingua", lngLanguge.ToString)
+                For Each voce As enmDcPrintHdsPropertyProperties In {enmDcPrintHdsPropertyProperties.dcphpp_Sigla, enmDcPrintHdsPropertyProperties.dcphpp_Ditta, enmDcPrintHdsPropertyProperties.dcphpp_Suddivisione}
+                    Dim strValore As String = Convert.ToString(GetProperty(AxPropertyGrid, voce).Value)
+                    If strValore <> pDsLocalize.GetString("strPredefinito") Then .WriteIniString(strFileIni, "Proprieta", voce.ToString.Substring(7), strValore)
+                Next
+            End With
         Next
     End Sub
+
+    ''' <summary>
+    ''' The member whose entry the user picked in a list item, read back through the captions
+    ''' AddPropertyList gives the list; 0 (Default) when the item still shows the value it was loaded
+    ''' with.
+    ''' </summary>
+    Private Function ValoreScelto(ByVal Id As enmDcPrintHdsPropertyProperties, ByVal Tipo As Type) As Integer
+        Dim strValore As String = Convert.ToString(GetProperty(AxPropertyGrid, Id).Value)
+        For Each membro As Object In [Enum].GetValues(Tipo)
+            If strValore = pDsLocalize.GetString(Tipo.Name & "_" & membro.ToString) Then Return CInt(membro)
+        Next
+        Return 0
+    End Function
 
     Public WriteOnly Property FilesHds() As String()
         Set(ByVal value As String())

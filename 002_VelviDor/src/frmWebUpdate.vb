@@ -6,12 +6,12 @@ Imports System.Xml
 Imports System.IO.Compression
 
 Public Class frmWebUpdate
-    Private Enum enmAttivitaWebUpdate
+    Private Enum enmAttivita
         Idle = 0
-        CfgDcNetDownloading = 1
+        CfgDownloading = 1
         XmlDsNetServersDownloading = 2
-        DcNetDownloading = 3
-        DcNetDecompressing = 4
+        VelviDorDownloading = 3
+        VelviDorDecompressing = 4
         DcNetUpdateDownloading = 5
         DcNetUpdateDecompressing = 6
         Completed = 7
@@ -27,7 +27,7 @@ Public Class frmWebUpdate
     Private Delegate Sub CheckUpdateFinishedInvoker(ByVal NewVersionAvaible As Boolean)
     Private Delegate Sub ExtractProgressInvoker(ByVal current As Integer, ByVal total As Integer)
 
-    Private Attivita As enmAttivitaWebUpdate = enmAttivitaWebUpdate.Idle
+    Private Attivita As enmAttivita = enmAttivita.Idle
     Private mobjWebClient As WebClient
     Private mobjStream As Stream
     Private mobjFile As FileStream
@@ -39,7 +39,7 @@ Public Class frmWebUpdate
         If btnDownload.Enabled = True Then
             btnDownload.Enabled = False
             btnAnnulla.Enabled = True
-            Attivita = enmAttivitaWebUpdate.CfgDcNetDownloading
+            Attivita = enmAttivita.CfgDownloading
             lblInfo.Text = pDsLocalize.GetDescription(Attivita)
             lblError.Text = String.Empty
 
@@ -49,7 +49,7 @@ Public Class frmWebUpdate
                 DisplayBar(0)
                 Download(DcSettings.URLAggiornamenti & "/dcnetupdate.txt?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupdate.txt")
             Else
-                Attivita = enmAttivitaWebUpdate.Completed
+                Attivita = enmAttivita.Completed
                 CheckUpdateCompleted(False)
             End If
         End If
@@ -67,14 +67,14 @@ Public Class frmWebUpdate
     End Function
     Public Sub CheckUpdate()
         If DcSettings.AttivaWebUpdate Then
-            lblInfo.Text = pDsLocalize.GetDescription(enmAttivitaWebUpdate.CfgDcNetDownloading)
+            lblInfo.Text = pDsLocalize.GetDescription(enmAttivita.CfgDownloading)
             Dim lngSize As Long = GetDownloadFileSize(DcSettings.URLAggiornamenti & "/dcnetupdate.txt")
             If lngSize > 0 Then
                 mintContentLength = CInt(lngSize / 1024) + 1
                 DisplayBar(0)
                 CheckUpdate(DcSettings.URLAggiornamenti & "/dcnetupdate.txt", DcSettings.DirectoryDownload & "\dcnetupdate.txt")
             Else
-                Attivita = enmAttivitaWebUpdate.Completed
+                Attivita = enmAttivita.Completed
                 DownloadCompleted(False)
             End If
         Else
@@ -138,39 +138,40 @@ Public Class frmWebUpdate
                 mobjWebClient.Dispose()
                 If btnAnnulla.Enabled Then
                     Select Case Attivita
-                        Case enmAttivitaWebUpdate.CfgDcNetDownloading
+                        Case enmAttivita.CfgDownloading
                             File.Copy(DcSettings.DirectoryDownload & "\dcnetupdate.txt", DcSettings.DirectoryAggiornamento & "\dcnetupdate.txt", True)
                             Dim Aggiornamento As enmAggiornamento = AggiornamentoDisponibile()
                             If (Aggiornamento And enmAggiornamento.XmlDsNetServers) = enmAggiornamento.XmlDsNetServers Then
-                                Attivita = enmAttivitaWebUpdate.XmlDsNetServersDownloading
+                                Attivita = enmAttivita.XmlDsNetServersDownloading
                                 Download(DcSettings.URLAggiornamenti & "/dsnetservers.xml?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dsnetservers.xml")
                             ElseIf (Aggiornamento And enmAggiornamento.DcNet) = enmAggiornamento.DcNet Then
                                 Dim DownloadSize As Long = GetDownloadFileSize(DcSettings.URLAggiornamenti & "/dcnetupdate.zip")
-                                mintContentLength = DownloadSize / 1024
+                                mintContentLength = CInt(DownloadSize / 1024) + 1
                                 Invoke(New BarInvoker(AddressOf DisplayBar), 0)
-                                Attivita = enmAttivitaWebUpdate.DcNetDownloading
+                                Attivita = enmAttivita.VelviDorDownloading
                                 Download(DcSettings.URLAggiornamenti & "/dcnetupdate.zip?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupdate.zip")
                             Else
                                 Me.Invoke(New DownloadFinishedInvoker(AddressOf DownloadCompleted), False)
                             End If
-                        Case enmAttivitaWebUpdate.XmlDsNetServersDownloading
+                        Case enmAttivita.XmlDsNetServersDownloading
                             File.Copy(DcSettings.DirectoryDownload & "\dsnetservers.xml", DcSettings.DirectoryAggiornamento & "\dsnetservers.xml", True)
                             File.Delete(DcSettings.DirectoryDownload & "\dsnetservers.xml")
                             If (AggiornamentoDisponibile() And enmAggiornamento.DcNet) = enmAggiornamento.DcNet Then
                                 Dim DownloadSize As Long = GetDownloadFileSize(DcSettings.URLAggiornamenti & "/dcnetupdate.zip")
-                                mintContentLength = DownloadSize / 1024
+                                mintContentLength = CInt(DownloadSize / 1024) + 1
                                 Invoke(New BarInvoker(AddressOf DisplayBar), 0)
-                                Attivita = enmAttivitaWebUpdate.DcNetDownloading
+                                Attivita = enmAttivita.VelviDorDownloading
                                 Download(DcSettings.URLAggiornamenti & "/dcnetupdate.zip?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupdate.zip")
                             Else
-                                Attivita = enmAttivitaWebUpdate.Completed
+                                Attivita = enmAttivita.Completed
                                 Me.Invoke(New DownloadFinishedInvoker(AddressOf DownloadCompleted), False)
                             End If
-                        Case enmAttivitaWebUpdate.DcNetDownloading
-                            Attivita = enmAttivitaWebUpdate.DcNetUpdateDownloading
+                        Case enmAttivita.VelviDorDownloading
+                            Attivita = enmAttivita.DcNetUpdateDownloading
+                            File.Delete(DcSettings.DirectoryDownload & "\dcnetupd.zip")
                             Download(DcSettings.URLAggiornamenti & "/dcnetupd.zip?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupd.zip")
-                        Case enmAttivitaWebUpdate.DcNetUpdateDownloading
-                            Attivita = enmAttivitaWebUpdate.DcNetDecompressing
+                        Case enmAttivita.DcNetUpdateDownloading
+                            Attivita = enmAttivita.VelviDorDecompressing
                             ExtractZips()
                     End Select
                 Else
@@ -187,8 +188,14 @@ Public Class frmWebUpdate
             mobjStream.Close()
             mobjFile.Close()
             mobjWebClient.Dispose()
-            Me.Invoke(New LabelInvoker(AddressOf LabelErrorUpdate), ex.Message)
-            Me.Invoke(New DownloadFinishedInvoker(AddressOf DownloadCompleted), False)
+            If Attivita = enmAttivita.DcNetUpdateDownloading Then
+                ' dcnetupd.zip is optional (ExtractZips looks for it): without it the main package is extracted all the same.
+                Attivita = enmAttivita.VelviDorDecompressing
+                ExtractZips()
+            Else
+                Me.Invoke(New LabelInvoker(AddressOf LabelErrorUpdate), ex.Message)
+                Me.Invoke(New DownloadFinishedInvoker(AddressOf DownloadCompleted), False)
+            End If
         End Try
     End Sub
     Private Sub DisplayBar(ByVal Value As Integer)
@@ -199,7 +206,7 @@ Public Class frmWebUpdate
             prgBar.Value = mintContentLength
         End If
         Dim p() As String = {DcSettings.URLAggiornamenti & "/dcnetupdate.zip", Value.ToString, mintContentLength.ToString, CInt((Value / mintContentLength) * 100).ToString}
-        lblInfo.Text = pDsLocalize.GetString(enmAttivitaWebUpdate.DcNetDownloading, p)
+        lblInfo.Text = pDsLocalize.GetString(enmAttivita.VelviDorDownloading, p)
     End Sub
     Private Sub LabelInfoUpdate(ByVal Text As String)
         lblInfo.Text = Text
@@ -220,14 +227,14 @@ Public Class frmWebUpdate
             lblInfo.Text = pDsLocalize.GetString("Aggiornamenti disabilitati")
         ElseIf Aborted Then
             lblInfo.Text = pDsLocalize.GetString("str_DownloadAnnullato")
-        ElseIf Attivita = enmAttivitaWebUpdate.Completed Then
+        ElseIf Attivita = enmAttivita.Completed Then
             lblInfo.Text = pDsLocalize.GetString(Attivita)
-        ElseIf Attivita = enmAttivitaWebUpdate.CfgDcNetDownloading Then
+        ElseIf Attivita = enmAttivita.CfgDownloading Then
             lblInfo.Text = pDsLocalize.GetString("str_NessunAggiornamento")
         Else
             lblInfo.Text = pDsLocalize.GetString("str_DownloadFallito")
         End If
-        Attivita = enmAttivitaWebUpdate.Idle
+        Attivita = enmAttivita.Idle
     End Sub
 #End Region
 #Region "Extract"
@@ -255,15 +262,15 @@ Public Class frmWebUpdate
             'dcnetupd.zip
             BasePath = Path.Combine(DcSettings.DirectoryDownload, "dcnetupd.zip")
             If File.Exists(BasePath) Then
-                Attivita = enmAttivitaWebUpdate.DcNetUpdateDecompressing
+                Attivita = enmAttivita.DcNetUpdateDecompressing
                 Dim currentFiles() As String = {"dcnetupd.zip"}
                 Me.Invoke(New LabelInvoker(AddressOf LabelInfoUpdate), pDsLocalize.GetString(Attivita, currentFiles))
                 ExtractZipNative(BasePath, DcSettings.DirectoryAggiornamento)
             End If
-            Attivita = enmAttivitaWebUpdate.Completed
+            Attivita = enmAttivita.Completed
         Catch ex As Exception
             ' In caso di errore, scrive nella statusbar
-            Me.Invoke(New LabelInvoker(AddressOf LabelInfoUpdate), ex.Message)
+            Me.Invoke(New LabelInvoker(AddressOf LabelErrorUpdate), ex.Message)
         Finally
             Me.Invoke(New DownloadFinishedInvoker(AddressOf DownloadCompleted), False)
         End Try

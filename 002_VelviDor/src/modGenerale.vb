@@ -106,7 +106,7 @@ Module modGenerale
             ' cannot be parsed falls into Catch and gives the null-date text.
             Dim dtmTimestamp As Date = Date.FromOADate(CDbl(strData))
             If IsNullDate(dtmTimestamp) Then Return pDsLocalize.GetString("str_NullDate")
-            Return dtmTimestamp.ToString("dd/MM/yyyy mm:ss")
+            Return dtmTimestamp.ToString("dd/MM/yyyy HH:mm:ss")
         Catch
             Return pDsLocalize.GetString("str_NullDate")
         End Try

@@ -237,7 +237,7 @@ Public Class DcMetaDrawPrint
                                 ' The text is converted implicitly. Non-numeric text raises an
                                 ' exception here, before any thread starts.
                                 iWidth = .txtLarghezza.Text
-                                iHeight = .txtLarghezza.Text
+                                iHeight = .txtAltezza.Text
                                 oDialogSalva = New SaveFileDialog
                                 With oDialogSalva
                                     .DefaultExt = ".pdf"
@@ -264,11 +264,11 @@ Public Class DcMetaDrawPrint
                                         With oExportPdfParams
                                             .Orientation = iOrientation
                                             .Size = iPageSize
-                                            ' The entered size is multiplied by the resolution.
-                                            ' For example, 8.5 at 300 gives 2550. The result is
-                                            ' stored as Integer, so fractions are rounded.
-                                            .Width = iWidth * mPDFDocument.Resolution
-                                            .Height = iHeight * mPDFDocument.Resolution
+                                            ' The entered size, in centimetres, becomes dots at the
+                                            ' resolution. For example, 21.59 at 300 gives 2550. The
+                                            ' result is stored as Integer, so fractions are rounded.
+                                            .Width = iWidth / 2.54 * mPDFDocument.Resolution
+                                            .Height = iHeight / 2.54 * mPDFDocument.Resolution
                                         End With
                                         ' The structure is boxed as a copy for the thread, so
                                         ' later changes here do not reach it.

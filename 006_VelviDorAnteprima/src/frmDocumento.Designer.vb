@@ -44,7 +44,6 @@ Partial Class frmDocumento
         Me.xcbMain.OcxState = CType(resources.GetObject("xcbMain.OcxState"), System.Windows.Forms.AxHost.State)
         Me.xcbMain.Size = New System.Drawing.Size(24, 24)
         Me.xcbMain.TabIndex = 1
-        Me.xcbMain.UseWaitCursor = True
         '
         'ximTB
         '
@@ -54,7 +53,6 @@ Partial Class frmDocumento
         Me.ximTB.OcxState = CType(resources.GetObject("ximTB.OcxState"), System.Windows.Forms.AxHost.State)
         Me.ximTB.Size = New System.Drawing.Size(24, 24)
         Me.ximTB.TabIndex = 2
-        Me.ximTB.UseWaitCursor = True
         '
         'MetaDrawPro
         '
@@ -65,7 +63,6 @@ Partial Class frmDocumento
         Me.MetaDrawPro.Size = New System.Drawing.Size(265, 208)
         Me.MetaDrawPro.TabIndex = 0
         Me.MetaDrawPro.TextVAlign = BTIS.MetaDraw.TextVAlign.mdVTextAlignBottom
-        Me.MetaDrawPro.UseWaitCursor = True
         Me.MetaDrawPro.Visible = False
         Me.MetaDrawPro.WarningForUnsupportedOperatingSystem = False
         '
@@ -77,7 +74,6 @@ Partial Class frmDocumento
         Me.xdpMain.OcxState = CType(resources.GetObject("xdpMain.OcxState"), System.Windows.Forms.AxHost.State)
         Me.xdpMain.Size = New System.Drawing.Size(24, 24)
         Me.xdpMain.TabIndex = 5
-        Me.xdpMain.UseWaitCursor = True
         '
         'tmrCaricaDocumento
         '
@@ -97,7 +93,6 @@ Partial Class frmDocumento
         Me.Name = "frmDocumento"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.WindowsDefaultBounds
         Me.Text = "frmDocumento"
-        Me.UseWaitCursor = True
         CType(Me.xcbMain, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ximTB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.MetaDrawPro, System.ComponentModel.ISupportInitialize).EndInit()

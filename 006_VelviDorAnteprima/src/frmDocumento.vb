@@ -298,7 +298,7 @@ Public Class frmDocumento
         End With
 
         'Aggiungo le proprietà
-        With PaneMiniature
+        With Pane
             .Title = pDsLocalize.GetDescription(modDockingPaneControl.enmPanesID.pid_Proprieta)
             ' Handle is only available because the child forms are created in New, before Load
             ' calls this method.
@@ -310,7 +310,7 @@ Public Class frmDocumento
         End With
 
         'Aggiungo il pane delle pagine
-        With Pane
+        With PaneMiniature
             .Title = pDsLocalize.GetDescription(modDockingPaneControl.enmPanesID.pid_Pagine)
             .Handle = Me.mfrmMiniature.Handle.ToInt32
             .MinTrackSize.SetSize(150, 100)
@@ -459,10 +459,6 @@ Public Class frmDocumento
                     Me.RipristinaToolsZoom()
                     .Checked = True
 
-                ' Once used, the command stays checked and disabled.
-                Case enmToolsID.tid_Visualizza_Pagine
-                    .Checked = True
-                    .Enabled = False
                 ' Pane ids share this Select with the tool ids. If a pane id equalled a tool id,
                 ' the earlier Case would take it.
                 Case modDockingPaneControl.enmPanesID.pid_Pagine, modDockingPaneControl.enmPanesID.pid_Proprieta
@@ -791,6 +787,7 @@ ErrExit:
                 Me.mfrmMiniature.AggiornaPaginaCorrente()
             Else
                 lvwItem.Selected = True
+                Me.mfrmMiniature.MostraPagina()
             End If
 
         Catch ex As IO.IOException
@@ -1060,13 +1057,13 @@ ErrExit:
                 Dim objPagina As DsDocPagina
                 Dim lvwItem As XtremeSuiteControls.ListViewItem
                 With .Pagine
-                    For Each File As FileInfo In dirinfo.GetFiles("*.vds")
+                    For Each File As FileInfo In dirinfo.GetFiles("*.vds").OrderBy(Function(f) f.Name)
                         'Aggiunge una pagina alla collezione del documento
                         objPagina = .Nuova()
 
                         'Aggiunge una pagina alla ListView
                         i += 1
-                        ' Page numbers and keys follow the enumeration order of GetFiles.
+                        ' Page numbers and keys follow the file names (000001.vds, 000002.vds, ...).
                         lvwItem = Me.mfrmMiniature.lvwPagine.ListItems.Add(Key:="K" & i.ToString, Text:=i.ToString, Icon:=0)
                         lvwItem.Tag = File.FullName
                         If i = 1 Then
@@ -1091,7 +1088,7 @@ ErrExit:
                     Next
                 End With
                 'Aggiorna l'immagine quale pagina corrente
-                Me.mfrmMiniature.AggiornaPaginaCorrente()
+                Me.mfrmMiniature.MostraPagina()
             End If
 
         End With

@@ -172,6 +172,8 @@ Public Class ConnessioneTcp
             InviaFile(fIntestazione)
             Attendi(ack)
             For Each fPagina As FileInfo In pagine
+                ' A page every 300 ms, as on the hub, so that a person can cancel.
+                Threading.Thread.Sleep(300)
                 Invia(mComandi.ServerToClient.Richieste.RichiestaInvioFile)
                 Attendi(.InfoFile1DaRicevere)
                 Dim infoFile As New DsTcpUdtInfoFile1()

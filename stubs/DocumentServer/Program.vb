@@ -3,7 +3,7 @@
 Module Program
 
     ''' <summary>
-    ''' DocumentServer --tcp PORT --documenti FOLDER [--nome NAME] [--http PORT]. Port 0 takes a free port; the
+    ''' DocumentServer --tcp PORT --documenti FOLDER [--nome NAME] [--http PORT [--aggiornamenti FOLDER]]. Port 0 takes a free port; the
     ''' line "tcp 127.0.0.1:PORT" (and "http 127.0.0.1:PORT") tells which. Control lines: see README.
     ''' </summary>
     Function Main(ByVal args As String()) As Integer
@@ -11,19 +11,21 @@ Module Program
         Dim intPortaHttp As Integer = -1
         Dim strDocumenti As String = Environment.CurrentDirectory
         Dim strNome As String = "DocumentServer"
+        Dim strAggiornamenti As String = Nothing
         For i As Integer = 0 To args.Length - 2 Step 2
             Select Case args(i)
                 Case "--tcp" : intPortaTcp = CInt(args(i + 1))
                 Case "--http" : intPortaHttp = CInt(args(i + 1))
                 Case "--documenti" : strDocumenti = args(i + 1)
                 Case "--nome" : strNome = args(i + 1)
+                Case "--aggiornamenti" : strAggiornamenti = args(i + 1)
             End Select
         Next
 
         Dim server As New ServerTcp(intPortaTcp, strDocumenti, strNome)
         server.Avvia()
         Dim web As ServerWeb = Nothing
-        If intPortaHttp >= 0 Then web = New ServerWeb(intPortaHttp, strDocumenti, strNome, intPortaTcp) : web.Avvia()
+        If intPortaHttp >= 0 Then web = New ServerWeb(intPortaHttp, strDocumenti, strNome, intPortaTcp) With {.Aggiornamenti = strAggiornamenti} : web.Avvia()
 
         Do
             Dim strRiga As String = Console.ReadLine()

@@ -1,5 +1,5 @@
 ' Stand-in for the document server: its web side on a loopback port. The preview server's SignalR hub (documents
-' made from folders, notices, refusal), the discovery and route-confirmation endpoints and the site list.
+' made from folders, notices, refusal), the discovery and route-confirmation endpoints, the site list and the update files.
 Imports System.Collections.Concurrent
 Imports System.Net
 Imports System.Text.Json
@@ -8,6 +8,7 @@ Imports Microsoft.AspNetCore.Hosting
 Imports Microsoft.AspNetCore.Http
 Imports Microsoft.AspNetCore.SignalR
 Imports Microsoft.Extensions.DependencyInjection
+Imports Microsoft.Extensions.FileProviders
 Imports Microsoft.Extensions.Hosting
 Imports Microsoft.Extensions.Logging
 
@@ -37,6 +38,11 @@ Public Class ServerWeb
     ''' The route discovery gives: the TCP endpoint (True) or this server's URL.
     ''' </summary>
     Public Property RottaTcp As Boolean
+    ''' <summary>
+    ''' A folder whose files (dcnetupdate.txt, dsnetservers.xml, dcnetupdate.zip, dcnetupd.zip) are served as they
+    ''' are under /aggiornamenti, the program's URLAggiornamenti; Nothing serves none.
+    ''' </summary>
+    Public Property Aggiornamenti As String
 
     Public Sub New(ByVal Porta As Integer, ByVal Documenti As String, ByVal Nome As String, ByVal PortaTcp As Integer)
         mintPorta = Porta
@@ -54,6 +60,7 @@ Public Class ServerWeb
         builder.Services.AddSingleton(Of IHostLifetime)(New SenzaSegnali())
         mApp = builder.Build()
         mApp.Use(Function(ctx As HttpContext, successivo As RequestDelegate) Autorizza(ctx, successivo))
+        If Aggiornamenti IsNot Nothing Then mApp.UseStaticFiles(New StaticFileOptions With {.FileProvider = New PhysicalFileProvider(Path.GetFullPath(Aggiornamenti)), .RequestPath = "/aggiornamenti"})
         mApp.MapHub(Of HubDcNet)("/hub/dcnet")
         mApp.MapGet("/api/dcnet/get-sites", CType(Function() New String() {Url}, Func(Of String())))
         mApp.MapPost("/api/dcnet/discovery", CType(AddressOf Discovery, Func(Of JsonElement, Object)))

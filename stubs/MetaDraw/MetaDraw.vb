@@ -25,6 +25,8 @@ Public Class MetaDraw
         BackColor = SystemColors.AppWorkspace
         PicBackColor = Color.White
         PicBorderColor = Color.Gray
+        ' An empty A4 page (at 300 dpi / 15) until a picture is loaded, so a zoom is never computed on a zero size.
+        OrigWidth = 37200 : OrigHeight = 52620
         mBarraO.Visible = False
         mBarraV.Visible = False
         Controls.Add(mBarraO)

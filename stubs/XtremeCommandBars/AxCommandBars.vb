@@ -223,8 +223,16 @@ Namespace AxXtremeCommandBars
             CalcolaArea(True)
         End Sub
 
+        ''' <summary>
+        ''' As with an ActiveX control, an exception in the handler goes back to the control, which
+        ''' drops it (here after writing it to the standard error).
+        ''' </summary>
         Friend Sub SollevaExecute(ByVal Controllo As CommandBarControl)
-            RaiseEvent Execute(Me, New _DCommandBarsEvents_ExecuteEvent(Controllo))
+            Try
+                RaiseEvent Execute(Me, New _DCommandBarsEvents_ExecuteEvent(Controllo))
+            Catch ex As Exception
+                Console.Error.WriteLine(ex)
+            End Try
         End Sub
 
         ''' <summary>

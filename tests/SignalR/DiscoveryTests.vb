@@ -7,6 +7,7 @@ Public Class DiscoveryTests
 
    Private mintPortaTcp As Integer = PortaLibera()
    Private mServer As New ServerProva(mintPortaTcp)
+   Private mSalvate As Object() = Impostazioni()
 
    ''' <summary>
    ''' No address set; the discovery service is the stand-in server.
@@ -21,8 +22,17 @@ Public Class DiscoveryTests
    End Sub
 
    Public Sub Dispose() Implements IDisposable.Dispose
+      With VelviDor.My.MySettings.Default
+         .DsNetDiscoveryServerUrl = CStr(mSalvate(0)) : .IndirizzoRemoto = CStr(mSalvate(1)) : .PortaRemota = CInt(mSalvate(2)) : .DsNetPreviewServerUrl = CStr(mSalvate(3))
+      End With
       mServer.Dispose()
    End Sub
+
+   Private Shared Function Impostazioni() As Object()
+      With VelviDor.My.MySettings.Default
+         Return {.DsNetDiscoveryServerUrl, .IndirizzoRemoto, .PortaRemota, .DsNetPreviewServerUrl}
+      End With
+   End Function
 
    ''' <summary>
    ''' The TCP route names a port: the server is started on one that is free.

@@ -13,6 +13,7 @@ Public Class SignalRManagerTests
    Private mEventi As New BlockingCollection(Of String)
    Private mNotifiche As New BlockingCollection(Of String)
    Private mErrori As New BlockingCollection(Of Exception)
+   Private mstrPercorsoLavoro As String = VelviDor.My.MySettings.Default.PercorsoLavoro
 
    ''' <summary>
    ''' A two-page document in srv\doc1; the documents folder in a fresh work folder.
@@ -29,6 +30,7 @@ Public Class SignalRManagerTests
 
    Public Sub Dispose() Implements IDisposable.Dispose
       mManager.Disconnect().Wait(5000)
+      VelviDor.My.MySettings.Default.PercorsoLavoro = mstrPercorsoLavoro
       mServer.Dispose()
    End Sub
 
