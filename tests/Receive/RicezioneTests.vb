@@ -48,6 +48,8 @@ Public Class RicezioneTests
       ' Unhooks the form's handlers before the socket goes.
       GetType(Global.VelviDor.DocumentClient).GetProperty("mDcTcp", mcstFlags).SetValue(mForm, Nothing)
       dcTcp.Dispose()
+      ' Pages posted before are handed over now, while their folders are still there.
+      Application.DoEvents()
       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "frmDocumento").ToList()
          f.Dispose()
       Next
