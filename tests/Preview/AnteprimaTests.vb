@@ -38,6 +38,8 @@ Public Class AnteprimaTests
       Next
       Dim doc As New DsNetDocumenti.DsDocAnteprima
       doc.Carica(mstrCartella, "DOC3.dsa")
+      ' Gives this thread its message queue first: Mono starts a Windows Forms timer only on such a thread.
+      Application.DoEvents()
       mForm = New frmDocumento(True) With {.Documento = doc}
       mForm.Show()
       Dim fine = Date.Now.AddSeconds(10)
@@ -108,7 +110,11 @@ Public Class AnteprimaTests
       ' As ValueType, not Object: Visual Basic would set the field on a copy of the boxed structure.
       Dim parametri As ValueType = CType(Activator.CreateInstance(tipo), ValueType)
       tipo.GetField("Size").SetValue(parametri, [Enum].ToObject(tipo.GetField("Size").FieldType, PDFDocScout.PageSize.A4))
-      stampa.GetType().GetMethod("SalvaPdfThread", TUTTI).Invoke(stampa, {parametri})
+      ' An error box of the thread would wait for a click: it is closed, and the checks below fail.
+      Using chiudi As New Timer With {.Interval = 500, .Enabled = True}
+         AddHandler chiudi.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+         stampa.GetType().GetMethod("SalvaPdfThread", TUTTI).Invoke(stampa, {parametri})
+      End Using
 
       Using pdf = PdfDocument.Open(strPdf)
          Assert.Equal(3, pdf.NumberOfPages)
