@@ -2,8 +2,6 @@
 ' through the connection timer's tick as in the running program; the form is made, not shown.
 Imports System.Diagnostics
 Imports System.Drawing
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports VelviDor.TCP
@@ -19,18 +17,14 @@ Public Class RicezioneTests
    Private mFine As New Concurrent.BlockingCollection(Of Boolean)
 
    Public Sub New()
-      Dim l As New TcpListener(IPAddress.Loopback, 0)
-      l.Start()
-      Dim intPorta As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-      l.Stop()
-      mServer = New ServerProva(intPorta)
+      mServer = New ServerProva(0)
       Documento("doc1", 2)
       Documento("lungo", 10)
       With Global.VelviDor.My.MySettings.Default
          mSalvate = {.PercorsoLavoro, .IndirizzoRemoto, .PortaRemota, .DsNetPreviewServerUrl, .DsNetDiscoveryServerUrl}
          .PercorsoLavoro = Path.Combine(mServer.Cartella, "lavoro")
          .IndirizzoRemoto = "127.0.0.1"
-         .PortaRemota = intPorta
+         .PortaRemota = mServer.PortaTcp
          .DsNetPreviewServerUrl = String.Empty
          .DsNetDiscoveryServerUrl = mServer.Url
       End With

@@ -1,4 +1,4 @@
-' The stand-in document server (stubs/DocumentServer) run with dotnet for the SignalR and discovery tests, in a fresh
+' The stand-in document server (stubs/DocumentServer) run with dotnet for the tests, in a fresh
 ' temporary folder that holds the server's documents (srv) and the client's work folder (lavoro).
 Imports System.Collections.Concurrent
 Imports System.Diagnostics
@@ -6,13 +6,17 @@ Imports System.Diagnostics
 Friend Class ServerProva
    Implements IDisposable
 
-   Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "signalr-" & Guid.NewGuid().ToString("N"))
+   Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "server-" & Guid.NewGuid().ToString("N"))
    Private mServer As Process
    Private mRighe As New BlockingCollection(Of String)
    ''' <summary>
    ''' http://127.0.0.1:PORT of the hub and the web endpoints.
    ''' </summary>
    Public ReadOnly Url As String
+   ''' <summary>
+   ''' The TCP port it listens on (a free one when asked for 0).
+   ''' </summary>
+   Public ReadOnly PortaTcp As Integer
 
    Public Sub New(ByVal PortaTcp As Integer)
       Directory.CreateDirectory(Path.Combine(Cartella, "srv"))
@@ -23,6 +27,8 @@ Friend Class ServerProva
       AddHandler mServer.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then mRighe.Add(e.Data)
       mServer.Start()
       mServer.BeginOutputReadLine()
+      Dim strTcp As String = AttendiRiga(Function(r) r.StartsWith("tcp "))
+      Me.PortaTcp = CInt(strTcp.Substring(strTcp.LastIndexOf(":"c) + 1))
       Url = "http://" & AttendiRiga(Function(r) r.StartsWith("http ")).Substring(5)
    End Sub
 

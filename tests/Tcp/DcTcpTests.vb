@@ -1,15 +1,13 @@
 ' 001: DcTcp receives documents from the stand-in document server (stubs/DocumentServer, started with dotnet).
 Imports System.Collections.Concurrent
-Imports System.Diagnostics
 Imports System.Threading
 Imports VelviDor.TCP
 
 Public Class DcTcpTests
    Implements IDisposable
 
-   Private mCartella As String = Path.Combine(Path.GetTempPath(), "dctcp-" & Guid.NewGuid().ToString("N"))
-   Private mServer As Process
-   Private mRigheServer As New BlockingCollection(Of String)
+   Private mServer As New ServerProva(0)
+   Private mCartella As String = mServer.Cartella
    Private WithEvents mDcTcp As DcTcp
    Private mEventi As New BlockingCollection(Of String)
    Private mPagine As New List(Of String)
@@ -27,39 +25,21 @@ Public Class DcTcpTests
       File.WriteAllBytes(Path.Combine(strDoc, "p1.vds"), Enumerable.Range(0, 20000).Select(Function(i) CByte(i Mod 251)).ToArray())
       File.WriteAllBytes(Path.Combine(strDoc, "p2.vds"), {1, 2, 3})
 
-      Dim strDll As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "DocumentServer", "bin", "Debug", "DocumentServer.dll"))
-      mServer = New Process()
-      mServer.StartInfo = New ProcessStartInfo("dotnet", """" & strDll & """ --tcp 0 --nome Prova --documenti """ & Path.Combine(mCartella, "srv") & """") With {
-         .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
-      AddHandler mServer.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then mRigheServer.Add(e.Data)
-      mServer.Start()
-      mServer.BeginOutputReadLine()
-      Dim strPorta As String = AttendiRiga(Function(r) r.StartsWith("tcp "))
-
       With VelviDor.My.MySettings.Default
          .PercorsoLavoro = Path.Combine(mCartella, "lavoro")
          .IndirizzoRemoto = "127.0.0.1"
-         .PortaRemota = CInt(strPorta.Substring(strPorta.LastIndexOf(":"c) + 1))
+         .PortaRemota = mServer.PortaTcp
       End With
       mDcTcp = New DcTcp()
       mDcTcp.Connetti()
       Assert.Equal("StatoConnessione True True", AttendiEvento())
-      AttendiRiga(Function(r) r.StartsWith("utente accettato"))
+      mServer.AttendiRiga(Function(r) r.StartsWith("utente accettato"))
    End Sub
 
    Public Sub Dispose() Implements IDisposable.Dispose
       mDcTcp.Dispose()
-      If Not mServer.HasExited Then mServer.Kill()
-      Directory.Delete(mCartella, True)
+      mServer.Dispose()
    End Sub
-
-   Private Function AttendiRiga(ByVal Condizione As Func(Of String, Boolean)) As String
-      Dim strRiga As String = Nothing
-      Do
-         Assert.True(mRigheServer.TryTake(strRiga, 20000), "the server did not answer")
-      Loop Until Condizione(strRiga)
-      Return strRiga
-   End Function
 
    Private Function AttendiEvento() As String
       Dim strEvento As String = Nothing
@@ -83,15 +63,10 @@ Public Class DcTcpTests
       mEventi.Add("Fine " & IdDocumento & " " & DocumentoDuplicato & " " & DocumentoVuoto)
    End Sub
 
-   Private Sub Invia(ByVal Comando As String)
-      mServer.StandardInput.WriteLine(Comando)
-      mServer.StandardInput.Flush()
-   End Sub
-
    <Fact>
    Public Sub RiceveDocumentoDiDuePagine()
       Assert.Equal("Prova", mDcTcp.NomeServer)
-      Invia("invia doc1")
+      mServer.Invia("invia doc1")
       Assert.Equal("Inizio DOC1 doc1.dsa", AttendiEvento())
       Assert.Equal("Fine DOC1 False False", AttendiEvento())
 
@@ -110,7 +85,7 @@ Public Class DcTcpTests
    Public Sub IntestazioneGiaPresente_DocumentoDuplicato()
       Dim strDocumenti As String = Path.Combine(mCartella, "lavoro", "Documenti")
       File.WriteAllText(Path.Combine(strDocumenti, "doc1.dsa"), "[Proprieta]" & vbCrLf & "Id=DOC1" & vbCrLf)
-      Invia("invia doc1")
+      mServer.Invia("invia doc1")
       Assert.EndsWith(" True False", AttendiEvento())
       Assert.Empty(mPagine)
       Assert.False(Directory.Exists(Path.Combine(strDocumenti, "DOC1")))
@@ -119,9 +94,9 @@ Public Class DcTcpTests
    <Fact>
    Public Sub Annulla_InviaAnnullaOperazioneDopoLaPagina()
       AddHandler mDcTcp.InizioRicezioneDocumento, Sub(id, nome) mDcTcp.AnnullaRicezioneDcumento = True
-      Invia("invia doc1")
-      AttendiRiga(Function(r) r = "< %$ICS_ANNULLAOPERAZIONE")
-      Assert.Equal("< %$ICS_FILERICEVUTOCORRETTAMENTE", AttendiRiga(Function(r) r.StartsWith("<")))
+      mServer.Invia("invia doc1")
+      mServer.AttendiRiga(Function(r) r = "< %$ICS_ANNULLAOPERAZIONE")
+      Assert.Equal("< %$ICS_FILERICEVUTOCORRETTAMENTE", mServer.AttendiRiga(Function(r) r.StartsWith("<")))
       AttendiEvento()
       Assert.Equal("Fine DOC1 False False", AttendiEvento())
       Assert.Single(mPagine)
