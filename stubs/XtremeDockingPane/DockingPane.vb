@@ -217,7 +217,7 @@ Namespace AxXtremeDockingPane
         Private ReadOnly mPannelli As New List(Of Pane)
         Private ReadOnly mTitolo As New Label() With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft, .AutoEllipsis = True}
         Private ReadOnly mChiudi As New Button() With {.Dock = DockStyle.Right, .Width = 22, .Text = "x", .FlatStyle = FlatStyle.Flat, .TabStop = False}
-        Private ReadOnly mLinguette As New ToolStrip() With {.Dock = DockStyle.Bottom, .GripStyle = ToolStripGripStyle.Hidden}
+        Private ReadOnly mLinguette As New ToolStrip() With {.Dock = DockStyle.Bottom, .GripStyle = ToolStripGripStyle.Hidden, .LayoutStyle = ToolStripLayoutStyle.Flow}
         Private ReadOnly mCorpo As New Panel() With {.Dock = DockStyle.Fill}
         Private ReadOnly mOwner As AxDockingPane
         Private mFronte As Pane
