@@ -1,73 +1,13 @@
 ' 002: the document list of the main window (CaricaListaDocumenti, EliminaDocumenti) on a documents folder made here.
-Imports System.Reflection
 Imports System.Windows.Forms
 
 Public Class DocumentiTests
-   Implements IDisposable
-
-   Private ReadOnly mstrLavoro As String = Path.Combine(Path.GetTempPath(), "DocumentiTests" & Guid.NewGuid().ToString("N"))
-   Private ReadOnly mstrPercorso, mstrDiscovery As String
-   Private Shared ReadOnly mfiLog As FieldInfo = GetType(Global.VelviDor.DocumentClient).Assembly.GetType("VelviDor.modGenerale").GetField("pDsLog")
-   Private ReadOnly mLog As Object = mfiLog.GetValue(Nothing)
-   Private ReadOnly mForm As Global.VelviDor.DocumentClient
-   Private ReadOnly mMessaggi As New List(Of Form)
-   Private mRisposta As New Timer
+   Inherits FinestraProva
 
    Public Sub New()
-      With Global.VelviDor.My.MySettings.Default
-         mstrPercorso = .PercorsoLavoro
-         mstrDiscovery = .DsNetDiscoveryServerUrl
-         .PercorsoLavoro = mstrLavoro
-         ' The server list of the toolbar is asked of a closed port.
-         .DsNetDiscoveryServerUrl = "http://127.0.0.1:1"
-         Directory.CreateDirectory(.DirectoryCorpi)
-         mfiLog.SetValue(Nothing, New FenroDor.Log.DsLog(mstrLavoro, "test"))
-      End With
-      mForm = New Global.VelviDor.DocumentClient()
       Chiama("InizializzaToolBar")
       Chiama("InizializzaReportDocumenti")
    End Sub
-
-   Public Sub Dispose() Implements IDisposable.Dispose
-      mRisposta.Dispose()
-      mForm.Dispose()
-      mfiLog.SetValue(Nothing, mLog)
-      Global.VelviDor.My.MySettings.Default.PercorsoLavoro = mstrPercorso
-      Global.VelviDor.My.MySettings.Default.DsNetDiscoveryServerUrl = mstrDiscovery
-      Directory.Delete(mstrLavoro, True)
-   End Sub
-
-   Private Sub Chiama(ByVal Metodo As String)
-      GetType(Global.VelviDor.DocumentClient).GetMethod(Metodo, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, Type.EmptyTypes, Nothing).Invoke(mForm, Nothing)
-   End Sub
-
-   Private Function Documenti() As String
-      Return Global.VelviDor.My.MySettings.Default.DirectoryDocumenti
-   End Function
-
-   Private Sub Intestazione(ByVal Nome As String, ByVal Id As String, ByVal Data As String)
-      File.WriteAllLines(Path.Combine(Documenti(), Nome & ".dsa"), {"[Proprieta]", "Id=" & Id, "Descrizione=Doc " & Id, "Data=" & Data})
-   End Sub
-
-   ''' <summary>Answers every message box shown from now on with Risposta and records each one.</summary>
-   Private Sub Rispondi(ByVal Risposta As DialogResult)
-      mRisposta = New Timer With {.Interval = 100}
-      AddHandler mRisposta.Tick, Sub()
-                            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                               If Not mMessaggi.Contains(f) Then mMessaggi.Add(f)
-                               f.DialogResult = Risposta
-                            Next
-                         End Sub
-      mRisposta.Start()
-   End Sub
-
-   Private Function Report() As AxXtremeReportControl.AxReportControl
-      Return CType(GetType(Global.VelviDor.DocumentClient).GetProperty("xrpDocumenti", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mForm), AxXtremeReportControl.AxReportControl)
-   End Function
-
-   Private Function Records() As List(Of XtremeReportControl.ReportRecord)
-      Return Report().Records.Cast(Of XtremeReportControl.ReportRecord)().ToList()
-   End Function
 
    <Fact>
    Public Sub Caricamento_DueIntestazioni_DueRecordConIdDescrizioneData()
