@@ -231,17 +231,10 @@ Namespace XtremeReportControl
         End Sub
     End Class
 
-    Public Class ReportColumns
+    ''' <summary>The list behind Columns and SortOrder: count, position (0-based), clear, enumerate.</summary>
+    Public MustInherit Class ElencoColonne
         Implements IEnumerable(Of ReportColumn)
-        Private ReadOnly mLista As New List(Of ReportColumn)
-        Friend Controllo As AxReportControl
-
-        ''' <summary>A column that shows the record item number ItemIndex.</summary>
-        Public Function Add(ByVal ItemIndex As Integer, ByVal Caption As String, ByVal Width As Integer, ByVal Resizable As Boolean) As ReportColumn
-            Dim c As New ReportColumn() With {.Controllo = Controllo, .ItemIndex = ItemIndex, .Caption = Caption, .Width = Width, .Resizable = Resizable}
-            mLista.Add(c)
-            Return c
-        End Function
+        Protected ReadOnly mLista As New List(Of ReportColumn)
 
         Public Sub DeleteAll()
             mLista.Clear()
@@ -268,38 +261,26 @@ Namespace XtremeReportControl
         End Function
     End Class
 
+    Public Class ReportColumns
+        Inherits ElencoColonne
+        Friend Controllo As AxReportControl
+
+        ''' <summary>A column that shows the record item number ItemIndex.</summary>
+        Public Function Add(ByVal ItemIndex As Integer, ByVal Caption As String, ByVal Width As Integer, ByVal Resizable As Boolean) As ReportColumn
+            Dim c As New ReportColumn() With {.Controllo = Controllo, .ItemIndex = ItemIndex, .Caption = Caption, .Width = Width, .Resizable = Resizable}
+            mLista.Add(c)
+            Return c
+        End Function
+    End Class
+
     ''' <summary>The columns the rows are sorted by, first one first.</summary>
     Public Class ReportColumnOrder
-        Implements IEnumerable(Of ReportColumn)
-        Private ReadOnly mLista As New List(Of ReportColumn)
+        Inherits ElencoColonne
 
         Public Sub Add(ByVal Column As ReportColumn)
             mLista.Remove(Column)
             mLista.Add(Column)
         End Sub
-
-        Public Sub DeleteAll()
-            mLista.Clear()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mLista.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Column(ByVal Index As Integer) As ReportColumn
-            Get
-                Return mLista(Index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of ReportColumn) Implements IEnumerable(Of ReportColumn).GetEnumerator
-            Return mLista.GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mLista.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>A shown row: one record. The program does not group, so no row is a group row.</summary>
