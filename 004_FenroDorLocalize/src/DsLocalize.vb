@@ -279,7 +279,7 @@ Public Class DsLocalize
         Try
             Dim s As String = RM_String.GetString(value & "_Description")
             If s IsNot Nothing Then
-                Return s
+                Return ReplaceParam(s, arg)
             Else
                 Return GetString(value, arg)
             End If

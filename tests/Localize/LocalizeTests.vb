@@ -31,6 +31,7 @@ Public Class LocalizeTests
    Public Sub GetDescription_ButtonKeyOrDescriptionAttribute()
       Assert.Equal("Accetto", loc.GetDescription(DsLocalize.DsLocalizeCommonButton.dslcb_AccettoTermini))
       Assert.Equal("Testo descritto", loc.GetDescription(enmProva.ep_Descritto))
+      Assert.Equal("Versione 1.2", loc.GetDescription("str_Versione", "1.2"))
    End Sub
 
    <Fact>
@@ -57,6 +58,7 @@ Public Class LocalizeTests
       Assert.Equal("No", testo)
       Assert.Equal(DsLocalize.DsLocalizeCommonSiNo.dslcyn_No, loc.GetEnumValue(testo, GetType(DsLocalize.DsLocalizeCommonSiNo)))
       Assert.Null(loc.GetEnumValue("Forse", GetType(DsLocalize.DsLocalizeCommonSiNo)))
+      Assert.Equal(DsLocalize.DsLocalizeLinguaBradarenShort.dsllps_Francese, loc.GetEnumValue("FR", GetType(DsLocalize.DsLocalizeLinguaBradarenShort)))
    End Sub
 
 End Class
