@@ -1,7 +1,9 @@
 ' Stand-in for the Windows Installer automation object (ProgId "WindowsInstaller.Installer") that 005
 ' WindowsInstallerNet creates with CreateObject; under Mono, CreateObject finds this class by its ProgId in the
 ' assemblies beside the caller. A package or a patch is a text file of Name=Value lines (ProductCode,
-' ProductName, ProductVersion, UpgradeCode); installing one adds the product to a list kept for this process.
+' ProductName, ProductVersion, UpgradeCode); installing one records the product where Windows lists installed
+' programs, in the registry (Mono's, kept in files): HKLM Software\Microsoft\Windows\CurrentVersion\Uninstall\{ProductCode},
+' one value per property, so that it stays installed for later processes.
 
 <Flags>
 Public Enum MsiUILevel
@@ -18,15 +20,19 @@ End Enum
 <ProgId("WindowsInstaller.Installer")>
 Public Class Installer
 
-    ' Prodotti installati per ProductCode: le proprietà del pacchetto, più InstallSource e PackageName.
-    Private Shared ReadOnly Prodotti As New Dictionary(Of String, Dictionary(Of String, String))
+    ' Prodotti installati, una chiave per ProductCode: le proprietà del pacchetto, più InstallSource e PackageName.
+    Private Const Disinstalla As String = "Software\Microsoft\Windows\CurrentVersion\Uninstall"
 
     ' Nessuna interfaccia viene mostrata: il livello è solo conservato.
     Public Property UILevel As MsiUILevel
 
     Public ReadOnly Property Products As StringList
         Get
-            Return New StringList(Prodotti.Keys.ToList())
+            ' Solo le chiavi scritte da un'installazione; Mono scrive i nomi in minuscolo: il ProductCode si legge dal valore.
+            Using chiave As RegistryKey = Registry.LocalMachine.OpenSubKey(Disinstalla)
+                If chiave Is Nothing Then Return New StringList(New List(Of String))
+                Return New StringList((From n In chiave.GetSubKeyNames() Let p = Prodotti(n) Where p.ContainsKey("ProductCode") Select p("ProductCode")).ToList())
+            End Using
         End Get
     End Property
 
@@ -47,7 +53,7 @@ Public Class Installer
         Dim proprieta As Dictionary(Of String, String) = LeggiProprieta(pacchetto)
         proprieta("InstallSource") = Path.GetDirectoryName(Path.GetFullPath(pacchetto)) & "\"
         proprieta("PackageName") = Path.GetFileName(pacchetto)
-        Prodotti(proprieta("ProductCode")) = proprieta
+        Registra(proprieta)
     End Sub
 
     ' La patch indica con ProductCode il prodotto a cui si applica; le sue altre proprietà (es. ProductVersion) lo aggiornano.
@@ -57,6 +63,21 @@ Public Class Installer
         For Each voce In patch
             proprieta(voce.Key) = voce.Value
         Next
+        Registra(proprieta)
+    End Sub
+
+    Private Shared Function Prodotti(ProductCode As String) As Dictionary(Of String, String)
+        Using chiave As RegistryKey = Registry.LocalMachine.OpenSubKey(Disinstalla & "\" & ProductCode)
+            Return chiave.GetValueNames().ToDictionary(Function(n) n, Function(n) CStr(chiave.GetValue(n)))
+        End Using
+    End Function
+
+    Private Shared Sub Registra(proprieta As Dictionary(Of String, String))
+        Using chiave As RegistryKey = Registry.LocalMachine.CreateSubKey(Disinstalla & "\" & proprieta("ProductCode"))
+            For Each voce In proprieta
+                chiave.SetValue(voce.Key, voce.Value)
+            Next
+        End Using
     End Sub
 
     Private Shared Function LeggiProprieta(percorso As String) As Dictionary(Of String, String)

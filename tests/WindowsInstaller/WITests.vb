@@ -1,5 +1,7 @@
 ' 005: the WI helpers, through the Windows Installer stand-in (stubs/WindowsInstaller); a package there is a
-' text file of Name=Value properties. Paths joined with "\" need MONO_IOMAP=all (set by test.sh).
+' text file of Name=Value properties, installed products are kept in HKLM ...\Uninstall\{ProductCode}. Paths joined
+' with "\" need MONO_IOMAP=all (set by test.sh).
+Imports Microsoft.Win32
 Imports WindowsInstallerNet
 
 Public Class WITests
@@ -20,6 +22,8 @@ Public Class WITests
 
    Public Sub Dispose() Implements IDisposable.Dispose
       If Directory.Exists(Cartella) Then Directory.Delete(Cartella, True)
+      ' Il prodotto resta installato tra un processo e l'altro: lo si toglie.
+      Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Uninstall\" & Codice, False)
    End Sub
 
    <Fact>

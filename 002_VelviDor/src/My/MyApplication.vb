@@ -152,7 +152,7 @@ Namespace My
 
                     ' Lanciamo l'eseguibile di aggiornamento
                     Process.Start(
-                        """" & FileProgrammaAggiornamento & """",
+                        FileProgrammaAggiornamento,
                         """" & ApplicationSettings.DcSettings.DirectorySetup & """ """ & VersioneInUso & """ """ & VersioneAggiornamento & """ """ & VersioneSuccessiva & """ """ & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe""")
                     End
                 Else
