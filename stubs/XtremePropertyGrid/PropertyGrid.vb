@@ -182,9 +182,11 @@ Namespace XtremePropertyGrid
         Public ReadOnly Property Childs As PropertyGridItems
         Public ReadOnly Property Constraints As PropertyGridItemConstraints
 
-        ''' <summary>Set from code: shown, and no ValueChanged is raised.</summary>
+        ''' <summary>Set from code: shown, and no ValueChanged is raised. An enum item's value is a number, 0 when no entry is chosen.</summary>
         Public Property Value As Object
             Get
+                Dim n As Integer
+                If Type = PropertyItemType.xtpItemTypeEnum Then Return If(Integer.TryParse(Chiave(mValue), n), n, 0)
                 Return mValue
             End Get
             Set(ByVal v As Object)

@@ -181,4 +181,31 @@ Public Class DialogsTests
             End Try
          End Sub)
    End Sub
+
+   <Fact>
+   Public Sub StampaHds_StampantiDiverseRestanoAiFogli()
+      ConImpostazioni(
+         Sub()
+            Dim strDir = Path.Combine(Path.GetTempPath(), "fogli-" & Guid.NewGuid().ToString())
+            Directory.CreateDirectory(strDir)
+            File.WriteAllLines(Path.Combine(strDir, "Stampanti.ini"), {"[Stampanti]", "Stampante1=Laser1", "Numero1=1", "Stampante2=Laser2", "Numero2=2"})
+            Dim fogli = {Path.Combine(strDir, "a.hds"), Path.Combine(strDir, "b.hds")}
+            File.WriteAllLines(fogli(0), {"[Stampa]", "Stampante=Laser1", "Copie=1"})
+            File.WriteAllLines(fogli(1), {"[Stampa]", "Stampante=Laser2", "Copie=1"})
+            s.RHdsPercorsoFileStampantiBradaren = strDir
+            Dim ini As New DsNetFileIni.DsFileIni()
+            Try
+               Using f As New Global.VelviDor.frmStampaHds()
+                  f.FilesHds = fogli
+                  Assert.Equal(0, ChiudiMessaggi(AddressOf f.Show))
+                  Griglia(f).FindItem(109).Value = "3"
+                  Ok(f)
+               End Using
+               Assert.Equal({"Laser1", "Laser2"}, fogli.Select(Function(x) ini.ReadIniString(x, "Stampa", "Stampante")))
+               Assert.Equal({"3", "3"}, fogli.Select(Function(x) ini.ReadIniString(x, "Stampa", "Copie")))
+            Finally
+               Directory.Delete(strDir, True)
+            End Try
+         End Sub)
+   End Sub
 End Class
