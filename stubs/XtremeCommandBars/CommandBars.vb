@@ -327,6 +327,7 @@ Namespace XtremeCommandBars
                     it.AutoSize = False
                     it.Width = Math.Max(20, libero \ stirati.Count - it.Margin.Horizontal)
                 Next
+                mStrip.PerformLayout()
             Finally
                 mInAdatta = False
             End Try
@@ -507,7 +508,7 @@ Namespace XtremeCommandBars
                 Return mItem.Available
             End Get
             Set(ByVal value As Boolean)
-                mItem.Available = value
+                mItem.Visible = value ' under Mono, Available leaves a hosted control (a combo) shown
                 If mSeparatore IsNot Nothing Then mSeparatore.Available = value
                 mBar.AdattaLarghezze()
             End Set
