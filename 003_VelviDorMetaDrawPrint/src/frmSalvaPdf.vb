@@ -120,7 +120,7 @@ Public Class frmSalvaPdf
         End If
 
         Me.txtLarghezza.BackColor = IIf(Me.txtLarghezza.ReadOnly, Color.FromKnownColor(KnownColor.ButtonFace), Color.FromKnownColor(KnownColor.Window))
-        Me.txtLarghezza.BackColor = IIf(Me.txtAltezza.ReadOnly, Color.FromKnownColor(KnownColor.ButtonFace), Color.FromKnownColor(KnownColor.Window))
+        Me.txtAltezza.BackColor = IIf(Me.txtAltezza.ReadOnly, Color.FromKnownColor(KnownColor.ButtonFace), Color.FromKnownColor(KnownColor.Window))
     End Sub
 
     Private Sub ImpostaImpaginazione()
