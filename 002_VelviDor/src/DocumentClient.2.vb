@@ -197,6 +197,8 @@ Partial Public Class DocumentClient
 
         ' Hidden first so the window is gone while the disconnects run.
         Me.Hide()
+        ' The tray icon and its balloon go with the window (Mono leaves it out of components).
+        Me.ntfIcon.Dispose()
 
         ' Disconnect is called only on a live SignalR connection.
         If Me.mSignalRManager.Connected Then
