@@ -208,7 +208,9 @@ Namespace XtremeCommandBars
             mStrip = Strip
             mTipo = Tipo
             mControlli = New CommandBarControls(Me)
-            AddHandler mStrip.SizeChanged, Sub() AdattaLarghezze()
+            ' On Layout, which comes before the strip places its items: on SizeChanged they had
+            ' already overflowed with the old widths.
+            AddHandler mStrip.Layout, Sub() AdattaLarghezze()
         End Sub
 
         Friend ReadOnly Property StileMenu As Boolean
