@@ -494,8 +494,16 @@ Partial Public Class DocumentClient
                     ' Delete
                     currentText = ""
                 ElseIf e.keyCode >= 32 Then
-                    ' Caratteri normali
+                    ' Caratteri normali: letters and digits are their own key codes; the numeric pad and
+                    ' the punctuation of an address (the Oem keys, US names) are not.
                     Dim NewChar As String = Chr(e.keyCode).ToString()
+                    Select Case CType(e.keyCode, Keys)
+                        Case Keys.NumPad0 To Keys.NumPad9 : NewChar = CStr(e.keyCode - Keys.NumPad0)
+                        Case Keys.OemPeriod, Keys.Decimal : NewChar = If((e.shift And 1) = 1, ":", ".")
+                        Case Keys.OemSemicolon : NewChar = If((e.shift And 1) = 1, ":", ";")
+                        Case Keys.OemQuestion, Keys.Divide : NewChar = "/"
+                        Case Keys.OemMinus, Keys.Subtract : NewChar = "-"
+                    End Select
                     currentText = currentText & NewChar
                 Else
                     ' Keys.Control, Keys.Alt, e.keyCode = 27 (Esc), etc.
@@ -519,7 +527,7 @@ Partial Public Class DocumentClient
 
                 ' Ordina mettendo prima gli URL che contengono il testo cercato, poi in ordine alfabetico
                 Dim filteredAndSortedUrls As List(Of String) = mListaServerCompleta _
-                    .OrderByDescending(Function(url) url.Contains(searchCriteria)) _
+                    .OrderByDescending(Function(url) url.ToLower().Contains(searchCriteria)) _
                     .ThenBy(Function(url) url) _
                     .ToList()
 

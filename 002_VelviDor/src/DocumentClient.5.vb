@@ -90,7 +90,7 @@ Partial Public Class DocumentClient
     Private Sub xrpDocumenti_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles xrpDocumenti.PreviewKeyDown
         Select Case e.KeyCode
             Case Keys.Enter
-                VisualizzaDocumento(xrpDocumenti.FocusedRow.Record(0).Tag.ToString)
+                If xrcIsValidFocusedRow(xrpDocumenti) Then VisualizzaDocumento(xrpDocumenti.FocusedRow.Record(0).Tag.ToString)
             Case Keys.F2
                 If xrcIsValidFocusedRow(xrpDocumenti) Then
                     xrcEditColumn(xrpDocumenti, xrpDocumenti.Columns.Column(1))
@@ -223,6 +223,8 @@ Partial Public Class DocumentClient
                     ' indexes valid after each RemoveAt.
                     For i As Integer = .Count - 1 To 0 Step -1
                         Dim rec = xrpDocumenti.SelectedRows.Row(i).Record
+                        ' A group row has no record: there is nothing of it to delete.
+                        If .Row(i).GroupRow Then Continue For
                         Dim Documento As String = rec.Item(0).Tag.ToString
 
                         If Not .Row(i).GroupRow Then

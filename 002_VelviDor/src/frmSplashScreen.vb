@@ -39,7 +39,7 @@ Public Class frmSplashScreen
         If dtmOra.Month = 1 And dtmOra.Day = 1 Then imgSfondo = My.Resources.Nuovo_Anno_VelviDor_Sfondo_256
         If dtmOra.Month = 2 And (dtmOra.Day >= 8 And dtmOra.Day <= 14) Then imgSfondo = My.Resources.S_Valentino_di_VelviDor_Sfondo_256
         If dtmOra.Month = 3 And (dtmOra.Day >= 2 And dtmOra.Day <= 8) Then imgSfondo = My.Resources.Festa_Della_Donna_VelviDor_256
-        If dtmOra.Month = 10 And (dtmOra.Day >= 24 And dtmOra.Day <= 30) Then imgSfondo = My.Resources.Halloween_VelviDor_Sfondo_256
+        If dtmOra.Month = 10 And (dtmOra.Day >= 24 And dtmOra.Day <= 31) Then imgSfondo = My.Resources.Halloween_VelviDor_Sfondo_256
         If dtmOra.Month = 11 And (dtmOra.Day >= 6 And dtmOra.Day <= 11) Then imgSfondo = My.Resources.Compleannoi_VelviDor_Sfondo_256
         If dtmOra.Month = 12 And (dtmOra.Day >= 19 And dtmOra.Day <= 26) Then imgSfondo = My.Resources.Natale_VelviDor_Sfondo_256
 

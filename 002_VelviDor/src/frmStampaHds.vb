@@ -257,6 +257,7 @@ Public Class frmStampaHds
             With AxPropertyGrid
                 Dim puc As XtremePropertyGrid.PropertyGridUpdateContext
                 puc = .BeginUpdate()
+                Try
                 .VisualTheme = CType(8, XtremePropertyGrid.XTPPropertyGridVisualTheme)
                 ' Clearing first lets Ripristina rebuild the grid without duplicating items.
                 .Categories.Clear()
@@ -368,8 +369,10 @@ Public Class frmStampaHds
                     ConfiguraProperietaStampante(String.Empty)
                 End If
 
-                ' This closes the update opened by BeginUpdate above.
+                Finally
+                ' This closes the update opened by BeginUpdate above, also when building the grid fails.
                 .EndUpdate(puc)
+                End Try
             End With
 
 

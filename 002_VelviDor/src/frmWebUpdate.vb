@@ -47,7 +47,13 @@ Public Class frmWebUpdate
             If lngSize > 0 Then
                 mintContentLength = CInt(lngSize / 1024) + 1
                 DisplayBar(0)
-                Download(DcSettings.URLAggiornamenti & "/dcnetupdate.txt?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupdate.txt")
+                Try
+                    Download(DcSettings.URLAggiornamenti & "/dcnetupdate.txt?dc=" & Environment.TickCount.ToString, DcSettings.DirectoryDownload & "\dcnetupdate.txt")
+                Catch ex As Exception
+                    ' As when the transfer itself fails: the error shown, the buttons back.
+                    lblError.Text = ex.Message
+                    DownloadCompleted(False)
+                End Try
             Else
                 Attivita = enmAttivita.Completed
                 CheckUpdateCompleted(False)
@@ -61,7 +67,8 @@ Public Class frmWebUpdate
             resp.Close()
             GetDownloadFileSize = resp.ContentLength
         Catch ex As Exception
-            lblError.Text = ex.Message
+            ' Also called from the download callback, on a worker thread.
+            If lblError.InvokeRequired Then Me.Invoke(New LabelInvoker(AddressOf LabelErrorUpdate), ex.Message) Else lblError.Text = ex.Message
             GetDownloadFileSize = -1
         End Try
     End Function
@@ -72,7 +79,12 @@ Public Class frmWebUpdate
             If lngSize > 0 Then
                 mintContentLength = CInt(lngSize / 1024) + 1
                 DisplayBar(0)
-                CheckUpdate(DcSettings.URLAggiornamenti & "/dcnetupdate.txt", DcSettings.DirectoryDownload & "\dcnetupdate.txt")
+                Try
+                    CheckUpdate(DcSettings.URLAggiornamenti & "/dcnetupdate.txt", DcSettings.DirectoryDownload & "\dcnetupdate.txt")
+                Catch ex As Exception
+                    lblError.Text = ex.Message
+                    CheckUpdateCompleted(False)
+                End Try
             Else
                 Attivita = enmAttivita.Completed
                 DownloadCompleted(False)

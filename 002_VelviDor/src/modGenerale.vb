@@ -148,7 +148,9 @@ Module modGenerale
     Public Function IsStandalone() As Boolean
         ' Standalone means the Document Server MT install key cannot be opened. Which registry
         ' view is read depends on whether the process runs as 32-bit or 64-bit.
-        Return My.Computer.Registry.LocalMachine.OpenSubKey("Software\GalroBex\Document Server MT\InstallDir", False) Is Nothing
+        Using Chiave As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\GalroBex\Document Server MT\InstallDir", False)
+            Return Chiave Is Nothing
+        End Using
     End Function
 
     Public Function GetUpTime() As TimeSpan

@@ -64,17 +64,20 @@ Module modProperyGrid
     Ris.Expanded = Expanded
     Return Ris
   End Function
-  Public Function AddSubCategory(ByVal Category As XtremePropertyGrid.PropertyGridItem, ByVal Title As String) As XtremePropertyGrid.PropertyGridItem
+  ''' <summary>
+  ''' As with AddCategory, a text Title is the localization key itself and the caller supplies Id.
+  ''' </summary>
+  Public Function AddSubCategory(ByVal Category As XtremePropertyGrid.PropertyGridItem, ByVal Id As Int32, ByVal Title As String) As XtremePropertyGrid.PropertyGridItem
     Dim Ris As XtremePropertyGrid.PropertyGridItem = Category.AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeCategory, pDsLocalize.GetString(Title))
-    Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
-    Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
+    Ris.Id = Id
+    Ris.Description = pDsLocalize.GetDescription(Title)
     Ris.Expanded = True
     Return Ris
   End Function
-  Public Function AddSubCategory(ByVal Category As XtremePropertyGrid.PropertyGridItem, ByVal Title As String, ByVal Expanded As Boolean) As XtremePropertyGrid.PropertyGridItem
+  Public Function AddSubCategory(ByVal Category As XtremePropertyGrid.PropertyGridItem, ByVal Id As Int32, ByVal Title As String, ByVal Expanded As Boolean) As XtremePropertyGrid.PropertyGridItem
     Dim Ris As XtremePropertyGrid.PropertyGridItem = Category.AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeCategory, pDsLocalize.GetString(Title))
-    Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
-    Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
+    Ris.Id = Id
+    Ris.Description = pDsLocalize.GetDescription(Title)
     Ris.Expanded = Expanded
     Return Ris
   End Function
@@ -87,7 +90,7 @@ Module modProperyGrid
     ' and each entry lands in whichever category was added most recently.
     Dim Ris As XtremePropertyGrid.PropertyGridItem = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(Type, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
     Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
-    Ris.Description = pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString.GetType.Name & "_" & Title.ToString)
+    Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
     Return Ris
   End Function
 #End Region
@@ -157,7 +160,7 @@ Module modProperyGrid
 
 #Region "Booleani"
   Public Function AddPropertyBoolean(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As System.Enum, ByVal Value As Boolean) As XtremePropertyGrid.PropertyGridItemBool
-    Dim Ris As XtremePropertyGrid.PropertyGridItemBool = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeText, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
+    Dim Ris As XtremePropertyGrid.PropertyGridItemBool = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeBool, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
     Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
     Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
     Return Ris
@@ -167,7 +170,7 @@ Module modProperyGrid
 #Region "Colori"
 
   Public Function AddPropertyColor(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As System.Enum, ByVal Value As XtremePropertyGrid.PropertyGridItemColorEditor) As XtremePropertyGrid.PropertyGridItemColor
-    Dim Ris As XtremePropertyGrid.PropertyGridItemColor = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeText, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
+    Dim Ris As XtremePropertyGrid.PropertyGridItemColor = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeColor, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
     Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
     Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
     Return Ris
@@ -181,7 +184,7 @@ Module modProperyGrid
   Public Function AddPropertyString(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As System.Enum, ByVal Value As Object) As XtremePropertyGrid.PropertyGridItem
     Dim Ris As XtremePropertyGrid.PropertyGridItem = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count).AddChildItem(XtremePropertyGrid.PropertyItemType.xtpItemTypeText, pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString), Value)
     Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
-    Ris.Description = pDsLocalize.GetString(Title.GetType.Name & "_" & Title.ToString)
+    Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
     Return Ris
   End Function
 
@@ -242,8 +245,8 @@ Module modProperyGrid
     ' other type throws InvalidCastException before Id is set.
     DirectCast(Ris, XtremePropertyGrid.PropertyGridItemOption).CheckBoxStyle = True
     Ris.Id = Title.GetType().GetField("value__").GetValue(Title)
-    Ris.Description = pDsLocalize.GetString(Value.GetType().Name & "_" & Title.ToString)
-    oCategory.Constraints.Add(pDsLocalize.GetString(Value), CInt(Value.GetType().GetField("value__").GetValue(Value)))
+    Ris.Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
+    Ris.Constraints.Add(pDsLocalize.GetString(Value), CInt(Value.GetType().GetField("value__").GetValue(Value)))
     Return Ris
   End Function
   Public Function AddPropertyCheckBoolean(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As System.Enum, ByVal Value As FenroDor.Localize.DsLocalize.DsLocalizeCommonSiNo) As XtremePropertyGrid.PropertyGridItem
@@ -251,7 +254,7 @@ Module modProperyGrid
     DirectCast(Ris, XtremePropertyGrid.PropertyGridItemOption).CheckBoxStyle = True
     With Ris
       .Id = Title.GetType().GetField("value__").GetValue(Title)
-      .Description = pDsLocalize.GetDescription(Value.GetType().Name & "_" & Title.ToString)
+      .Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
       ' The single check box always gets constraint value 1, whatever Value holds.
       .Constraints.Add(pDsLocalize.GetString(Value), 1)
     End With

@@ -20,6 +20,8 @@ Namespace XtremePropertyGrid
         xtpItemTypeCategory = 4
         PropertyItemCategory = 4
         propItemCategory = 4
+        xtpItemTypeBool = 5
+        xtpItemTypeColor = 6
     End Enum
 
     ''' <summary>Edit: the value can be typed; ComboButton/ListEl: picked from the Constraints; ExpandButton/FolderEl/FileEl: a "..." button raises InplaceButtonDown.</summary>
@@ -235,9 +237,9 @@ Namespace XtremePropertyGrid
             End Set
         End Property
 
-        ''' <summary>An option item is a PropertyGridItemOption; text and number items can be typed, enum and option items are picked from the Constraints.</summary>
+        ''' <summary>An option, bool or colour item is a PropertyGridItemOption, PropertyGridItemBool or PropertyGridItemColor; text and number items can be typed, enum and option items are picked from the Constraints.</summary>
         Public Function AddChildItem(ByVal Type As PropertyItemType, ByVal Caption As String, Optional ByVal Value As Object = Nothing) As PropertyGridItem
-            Dim it As PropertyGridItem = If(Type = PropertyItemType.xtpItemTypeOption, New PropertyGridItemOption(), New PropertyGridItem())
+            Dim it As PropertyGridItem = If(Type = PropertyItemType.xtpItemTypeOption, New PropertyGridItemOption(), If(Type = PropertyItemType.xtpItemTypeBool, New PropertyGridItemBool(), If(Type = PropertyItemType.xtpItemTypeColor, New PropertyGridItemColor(), New PropertyGridItem())))
             it.Prepara(Griglia, Type, Caption, Value)
             Childs.Aggiungi(it)
             Return it

@@ -145,6 +145,40 @@ Public Class DialogsTests
    End Sub
 
    <Fact>
+   Public Sub WebUpdate_CartellaDownloadMancante_ErroreEPulsanteDiNuovo()
+      ConImpostazioni(
+         Sub()
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start() : Dim porta = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+            Using http As New Net.HttpListener()
+               http.Prefixes.Add($"http://127.0.0.1:{porta}/")
+               http.Start()
+               Threading.Tasks.Task.Run(Sub()
+                                           Try
+                                              Do
+                                                 Dim c = http.GetContext()
+                                                 Dim b = Text.Encoding.ASCII.GetBytes("[Versione]")
+                                                 c.Response.ContentLength64 = b.Length
+                                                 c.Response.OutputStream.Write(b, 0, b.Length)
+                                                 c.Response.Close()
+                                              Loop
+                                           Catch
+                                           End Try
+                                        End Sub)
+               ' The size is read from the site, then the file cannot be written: no Download folder.
+               s.PercorsoLavoro = Path.Combine(Path.GetTempPath(), "dialogs-" & Guid.NewGuid().ToString())
+               s.URLAggiornamenti = $"http://127.0.0.1:{porta}"
+               s.AttivaWebUpdate = True
+               Using f As New Global.VelviDor.frmWebUpdate()
+                  f.DownloadUpdate()
+                  Assert.NotEqual("", f.Controls.Find("lblError", True)(0).Text)
+                  Assert.True(f.Controls.Find("btnDownload", True)(0).Enabled)
+               End Using
+            End Using
+         End Sub)
+   End Sub
+
+   <Fact>
    Public Sub StampaHds_OkScriveNeiFogli()
       ConImpostazioni(
          Sub()

@@ -31,6 +31,13 @@ Public Class DocumentiTests
    End Sub
 
    <Fact>
+   Public Sub Invio_SenzaRigaAFuoco_NessunDocumento()
+      Chiama("CaricaListaDocumenti")
+      GetType(Global.VelviDor.DocumentClient).GetMethod("xrpDocumenti_PreviewKeyDown", mcstFlags).Invoke(mForm, {Report(), New PreviewKeyDownEventArgs(Keys.Enter)})
+      Assert.Empty(Application.OpenForms.OfType(Of Global.VelviDor.Anteprima.frmDocumento)())
+   End Sub
+
+   <Fact>
    Public Sub IntestazioneDanneggata_Segnalata_NessunRecordEFileTenuto()
       Intestazione("a", "ID1", "2026-12-10 10:30:00")
       Intestazione("rotto", "ID9", "non una data")

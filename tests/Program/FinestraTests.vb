@@ -38,6 +38,17 @@ Public Class FinestraTests
    End Sub
 
    <Fact>
+   Public Sub ListaServer_IndirizzoDigitato_TestoDaiTasti()
+      Dim cmb = CType(Controllo("tid_VelviDor_Combo_DcNetServers", XTPControlType.xtpControlComboBox), CommandBarComboBox)
+      cmb.Text = ""
+      ' The keys as the combo box hands them on: digits, the dot and a digit of the numeric pad.
+      For Each k In {Keys.D1, Keys.D2, Keys.D7, Keys.OemPeriod, Keys.NumPad0}
+         GetType(AxXtremeCommandBars.AxCommandBars).GetMethod("TastoPremuto", mcstFlags).Invoke(Barre(), {cmb, New KeyEventArgs(k)})
+      Next
+      Assert.Equal("127.0", cmb.Text)
+   End Sub
+
+   <Fact>
    Public Sub Visualizza_DueVolte_UnaFinestraColDocumento()
       Intestazione("a", "ID1", "2026-12-10 10:30:00")
       Directory.CreateDirectory(Path.Combine(Documenti(), "ID1"))

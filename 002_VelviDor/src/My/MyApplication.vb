@@ -142,7 +142,9 @@ Namespace My
                 ' no = la versione è uguale e si cancella il comando di aggiornamento
                 ' si = la versione è a valore superiore e si entra nella procedura di aggiornamento
 
-                If VersioneAggiornamento > VersioneInUso Then
+                ' Compared as versions, part by part; no version installed yet counts as older.
+                Dim vAggiornamento, vInUso As Version
+                If Version.TryParse(VersioneAggiornamento, vAggiornamento) AndAlso (Not Version.TryParse(VersioneInUso, vInUso) OrElse vAggiornamento > vInUso) Then
 
                     ' Copiamo i file di aggiornamento nella cartella di impostazione e lanciamo il programma di aggiornamento
                     IO.File.Copy(FilePacchettoAggiornamento, ApplicationSettings.DcSettings.DirectorySetup & "\Document Client .NET.msi", True)
