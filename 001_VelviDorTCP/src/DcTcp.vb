@@ -32,8 +32,8 @@ Public Class DcTcp
     Private mInfoFile1 As New TcpUdt.DsTcpUdtInfoFile1
     Private mInfoDocumento1 As New TcpUdt.DsTcpUdtInfoDocumento1
     ''' <summary>
-    ''' Assigned only in NuovoDocumento for a document that is not linked; linked documents leave it
-    ''' unchanged.
+    ''' Cleared for every document; set only in NuovoDocumento for a document that is not linked, so
+    ''' a linked document keeps its pages.
     ''' </summary>
     Private mblnDocumentoDuplicato As Boolean = False
     Private mblnDocumentoVuoto As Boolean = False
@@ -48,6 +48,8 @@ Public Class DcTcp
                 isocket.EndConnect(ar)
                 mstrData = Nothing
                 mstrIncompleteBuffer = Nothing
+                ' A transfer cut off by the drop is not resumed: the new session starts idle.
+                mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_Idle
                 ' Parse state is cleared so text from an earlier session is not prefixed to new
                 ' messages. Only one read is pending at a time, each callback starting the next,
                 ' so mbytReadBuffer is never shared.
@@ -111,9 +113,9 @@ Public Class DcTcp
             ' For a duplicate document the bytes are still counted, so the count stays in step
             ' with the declared size, but nothing is written.
             If Not mblnDocumentoDuplicato Then
-                Dim f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoFile1.Nome), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
+                Using f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoFile1.Nome), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
                 f.Write(mbytReadBuffer, 0, BytesRead)
-                f.Close()
+                End Using
             End If
             sintCurrent += BytesRead
             ' A file ends only when the running count equals the declared size exactly. While a
@@ -124,8 +126,10 @@ Public Class DcTcp
                 If Not mblnDocumentoDuplicato Then
                     ' GetTempFileName creates an empty file in the temp folder. Only its name is
                     ' reused here, plus the page's own extension, to give a unique name:
-                    ' "tmp1A2B.tmp" with "page.pdf" gives "tmp1A2B.tmp.pdf".
-                    Dim strNewFileName As String = My.ApplicationSettings.DirectoryRicezione & "\" & System.IO.Path.GetFileName(System.IO.Path.GetTempFileName) & System.IO.Path.GetExtension(mInfoFile1.Nome)
+                    ' "tmp1A2B.tmp" with "page.pdf" gives "tmp1A2B.tmp.pdf". The empty file is then deleted.
+                    Dim strTempFileName As String = System.IO.Path.GetTempFileName
+                    Dim strNewFileName As String = My.ApplicationSettings.DirectoryRicezione & "\" & System.IO.Path.GetFileName(strTempFileName) & System.IO.Path.GetExtension(mInfoFile1.Nome)
+                    IO.File.Delete(strTempFileName)
                     ' The page is renamed only once complete, so the host is never handed a
                     ' partial file.
                     IO.File.Move(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoFile1.Nome), strNewFileName)
@@ -140,9 +144,9 @@ Public Class DcTcp
                 mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_Idle
             End If
         ElseIf mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_RicezioneFileScriptDocumentoInCorso Then
-            Dim f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeScript), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
+            Using f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeScript), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
             f.Write(mbytReadBuffer, 0, BytesRead)
-            f.Close()
+            End Using
             sintCurrent += BytesRead
             If sintCurrent = mInfoDocumento1.DimensioneScript Then
                 sintCurrent = 0
@@ -158,9 +162,9 @@ Public Class DcTcp
                 End If
             End If
         ElseIf mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_RicezioneFileCorpoDocumentoInCorso Then
-            Dim f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeCorpo), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
+            Using f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeCorpo), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
             f.Write(mbytReadBuffer, 0, BytesRead)
-            f.Close()
+            End Using
             sintCurrent += BytesRead
             If sintCurrent = mInfoDocumento1.DimensioneCorpo Then
                 sintCurrent = 0
@@ -172,9 +176,9 @@ Public Class DcTcp
             ' Only the header branch recreates the receive folder. The script and body branches
             ' rely on it already existing.
             If Not IO.Directory.Exists(My.ApplicationSettings.DirectoryRicezione) Then System.IO.Directory.CreateDirectory(My.ApplicationSettings.DirectoryRicezione)
-            Dim f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeIntestazione), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
+            Using f As New System.IO.FileStream(My.ApplicationSettings.DirectoryRicezione & "\" & NomeFileLocale(mInfoDocumento1.NomeIntestazione), IIf(sintCurrent > 0, IO.FileMode.Append, IO.FileMode.Create), System.IO.FileAccess.Write)
             f.Write(mbytReadBuffer, 0, BytesRead)
-            f.Close()
+            End Using
             sintCurrent += BytesRead
             If sintCurrent = mInfoDocumento1.DimensioneIntestazione Then
                 sintCurrent = 0
@@ -294,7 +298,7 @@ Public Class DcTcp
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Informa.InviaDocumento & CInt(My.ApplicationSettings.DcSettings.InviaDocumento).ToString)
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Informa.EmulaFronteRetro & CInt(My.ApplicationSettings.DcSettings.EmulaFronteRetro).ToString)
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Informa.ConfermoConnessione)
-                                    RaiseEvent StatoConnessione(mTcp.Client.Connected, True)
+                                    RaiseEvent StatoConnessione(mTcp.Client.Connected, False)
                                     mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_Idle
                                 Case pDsComandiTCP.ServerToClient.Informa.NomeServer
                                     mstrNomeServer = TagValore(arMessaggi(intCN))
@@ -306,6 +310,7 @@ Public Class DcTcp
                                     mInfoDocumento1.Buffer = Nothing
                                     mblnAnnullaRicezioneDocumento = False
                                     mblnDocumentoVuoto = False
+                                    mblnDocumentoDuplicato = False
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Richieste.InfoDocumento1DaRicevere)
                                     mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_AttendoInfoDocumento1DaRicevere
                                 Case pDsComandiTCP.ServerToClient.Richieste.RichiestaInvioFile
@@ -411,7 +416,8 @@ Public Class DcTcp
         eClient.UserToken = mTcp.Client
         eClient.DisconnectReuseSocket = True
         AddHandler eClient.Completed, AddressOf CallBackDisconnection
-        mTcp.Client.DisconnectAsync(eClient)
+        ' Completed is not raised when the disconnect ends at once.
+        If Not mTcp.Client.DisconnectAsync(eClient) Then CallBackDisconnection(mTcp.Client, eClient)
     End Function
 #End Region
     ''' <summary>

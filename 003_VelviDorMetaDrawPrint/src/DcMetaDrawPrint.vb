@@ -372,6 +372,9 @@ Public Class DcMetaDrawPrint
                 Frm.Close()
             End With
         Catch ex As Exception
+            ' The begun document is dropped and the progress form closed, as after an abort.
+            mPDFDocument.Abort()
+            Frm.Close()
             System.Windows.Forms.MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.GENERIC_ERROR, mPDFDocument.OutputFileName), My.Application.Info.Title, MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 

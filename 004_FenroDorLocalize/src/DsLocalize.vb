@@ -205,8 +205,10 @@ Public Class DsLocalize
             icone = CType(RM_Graphic.GetObject(Type.GetType.Name & "_" & Type.ToString), System.Drawing.Icon)
             If icone IsNot Nothing Then
                 ' Icon(Icon, Size) picks the version of the icon nearest 24 by 24 pixels before it
-                ' is turned into a bitmap.
-                .Image = New System.Drawing.Icon(icone, New Drawing.Size(24, 24)).ToBitmap
+                ' is turned into a bitmap; that icon is released once drawn.
+                Using icona24 As New System.Drawing.Icon(icone, New Drawing.Size(24, 24))
+                    .Image = icona24.ToBitmap
+                End Using
                 .TextAlign = Drawing.ContentAlignment.MiddleRight
                 .TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
             Else
@@ -575,7 +577,7 @@ Public Class DsLocalize
 
     Function GetHint(ByVal value As DsLocalizeCommonButton, ByVal ParamArray arg() As String) As String
         Try
-            Dim s As String = RM_String.GetString(value.GetType.Name & "_" & value.ToString)
+            Dim s As String = RM_String.GetString(value.GetType.Name & "_" & value.ToString & "_Hint")
             If s IsNot Nothing Then
                 Return s
             Else

@@ -219,10 +219,11 @@ namespace WindowsInstallerNet
             bool ret;
             try
             {
-                // Unlike InstallaAggiornamento there is no check for an empty source. When the
-                // product is not found, the path becomes @"\" + file name, at the root of the
-                // current drive.
-                string MWIProductSetupSource = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode) + 
+                // A patch needs the installed product: with no source found (not installed, or the
+                // lookup failed) there is nothing to patch.
+                string MWIProductInstallSource = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode);
+                if (MWIProductInstallSource.Length == 0) return false;
+                string MWIProductSetupSource = MWIProductInstallSource + 
                     @"\" + Path.GetFileName(PackagePath);
                 File.Copy(PackagePath, MWIProductSetupSource, true); // sovrascrive
                 WindowsInstaller.Installer MWI;
@@ -336,13 +337,11 @@ namespace WindowsInstallerNet
                         wipi.ProductUpdateCode = cUpdateCode;
                         wipi.InstalledProductName = cProductName;
                         VersionString = Strings.Split(MWI.get_ProductInfo(ProductCode, "VersionString"), ".", -1, CompareMethod.Binary);
-                        if (StringaEstesa) {
-                            int Major = int.Parse(VersionString[0]);
-                            int Minor = int.Parse(VersionString[1]);
-                            // A single product with a short or non-numeric version throws. The
-                            // empty catch then ends the whole enumeration, and only the products
-                            // added so far are returned.
-                            int GreaterMinor = int.Parse(VersionString[2]);
+                        int Major, Minor, GreaterMinor;
+                        // A product whose version is short or not numeric keeps its classic version
+                        // string, and the enumeration goes on.
+                        if (StringaEstesa && VersionString.Length >= 3 && int.TryParse(VersionString[0], out Major) &&
+                            int.TryParse(VersionString[1], out Minor) && int.TryParse(VersionString[2], out GreaterMinor)) {
                             wipi.InstalledVersion = Major.ToString("0000") + "." + Minor.ToString("0000") + ".0000." + GreaterMinor.ToString("0000");
                         }
                         else {

@@ -499,7 +499,8 @@ Public Class frmDocumento
     ''' an empty list nothing happens.
     ''' </summary>
     Private Sub VisualizzaPagina(ByVal Pagina As enmPagina)
-        Dim intPagina As Integer
+        ' With no page selected, next and previous go to the first page.
+        Dim intPagina As Integer = 1
         Dim singX As Single
 
         With Me.mfrmMiniature.lvwPagine

@@ -36,20 +36,21 @@ Module modProperyGrid
     End Function
 
     'Funzione che aggiunge una categoria
-    Public Function AddCategory(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As String) As PropertyGridItem
+    Public Function AddCategory(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Id As Int32, ByVal Title As String) As PropertyGridItem
+        ' A text title has no enum number: the caller supplies the Id, as for the subcategories below.
         Dim rItem As PropertyGridItem
         rItem = PropertyGrid.AddCategory(pDsLocalize.GetString(Title))
-        rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
+        rItem.Id = Id
         rItem.Description = pDsLocalize.GetDescription(Title)
         rItem.Expanded = True
         Return rItem
     End Function
 
     'Funzione che aggiunge una categoria
-    Public Function AddCategory(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Title As String, ByVal Expanded As Boolean) As PropertyGridItem
+    Public Function AddCategory(ByRef PropertyGrid As AxXtremePropertyGrid.AxPropertyGrid, ByVal Id As Int32, ByVal Title As String, ByVal Expanded As Boolean) As PropertyGridItem
         Dim rItem As PropertyGridItem
         rItem = PropertyGrid.AddCategory(pDsLocalize.GetString(Title))
-        rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
+        rItem.Id = Id
         rItem.Description = pDsLocalize.GetDescription(Title)
         rItem.Expanded = Expanded
         Return rItem
@@ -80,20 +81,20 @@ Module modProperyGrid
     End Function
 
     'Funzione che aggiunge una subcategoria
-    Public Function AddSubCategory(ByVal Category As PropertyGridItem, ByVal Title As String) As PropertyGridItem
+    Public Function AddSubCategory(ByVal Category As PropertyGridItem, ByVal Id As Int32, ByVal Title As String) As PropertyGridItem
         Dim rItem As PropertyGridItem
         rItem = Category.AddChildItem(PropertyItemType.propItemCategory, pDsLocalize.GetString(Title))
-        rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
+        rItem.Id = Id
         rItem.Description = pDsLocalize.GetDescription(Title)
         rItem.Expanded = True
         Return rItem
     End Function
 
     'Funzione che aggiunge una subcategoria
-    Public Function AddSubCategory(ByVal Category As PropertyGridItem, ByVal Title As String, ByVal Expanded As Boolean) As PropertyGridItem
+    Public Function AddSubCategory(ByVal Category As PropertyGridItem, ByVal Id As Int32, ByVal Title As String, ByVal Expanded As Boolean) As PropertyGridItem
         Dim rItem As PropertyGridItem
         rItem = Category.AddChildItem(PropertyItemType.propItemCategory, pDsLocalize.GetString(Title))
-        rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
+        rItem.Id = Id
         rItem.Description = pDsLocalize.GetDescription(Title)
         rItem.Expanded = Expanded
         Return rItem
@@ -111,7 +112,7 @@ Module modProperyGrid
         Categoria = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count)
         rItem = Categoria.AddChildItem(Type, pDsLocalize.GetString(Title), Value)
         rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
-        rItem.Description = pDsLocalize.GetString(Title)
+        rItem.Description = pDsLocalize.GetDescription(Title)
 
         Return rItem
 
@@ -194,7 +195,7 @@ Module modProperyGrid
         Dim Categoria As PropertyGridItem
 
         Categoria = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count)
-        rItem = Categoria.AddChildItem(PropertyItemType.propItemString, pDsLocalize.GetString(Title), Value)
+        rItem = Categoria.AddChildItem(PropertyItemType.propItemBool, pDsLocalize.GetString(Title), Value)
         rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
         rItem.Description = pDsLocalize.GetDescription(Title)
 
@@ -207,7 +208,7 @@ Module modProperyGrid
         Dim Categoria As PropertyGridItem
 
         Categoria = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count)
-        rItem = Categoria.AddChildItem(PropertyItemType.propItemString, pDsLocalize.GetString(Title), Value)
+        rItem = Categoria.AddChildItem(PropertyItemType.propItemColor, pDsLocalize.GetString(Title), Value)
         rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
         rItem.Description = pDsLocalize.GetDescription(Title)
 
@@ -222,7 +223,7 @@ Module modProperyGrid
         Categoria = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count)
         rItem = Categoria.AddChildItem(PropertyItemType.propItemString, pDsLocalize.GetString(Title), Value)
         rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
-        rItem.Description = pDsLocalize.GetString(Title)
+        rItem.Description = pDsLocalize.GetDescription(Title)
 
         Return rItem
     End Function
@@ -247,7 +248,8 @@ Module modProperyGrid
         Dim I As Object
 
         Categoria = PropertyGrid.Categories.Item(PropertyGrid.Categories.Count)
-        rItem = Categoria.AddChildItem(PropertyItemType.propItemString, pDsLocalize.GetString(Title), Value)
+        ' The value is shown as the choice of the same name among the Constraints below.
+        rItem = Categoria.AddChildItem(PropertyItemType.propItemString, pDsLocalize.GetString(Title), pDsLocalize.GetString(Value.ToString))
         rItem.Id = Title.GetType.GetField("value__").GetValue(Title)
         rItem.Description = pDsLocalize.GetDescription(Title)
         rItem.Flags = PropertyItemFlags.propItemFlagListEl

@@ -50,6 +50,8 @@ Module modWindowVersion
         Key = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows NT\CurrentVersion", False)
         ' Upper-cased so the tests below match regardless of case.
         VersioneWindowsInstallato = UCase(Key.GetValue("ProductName", String.Empty).ToString)
+        ' Windows 11 still names itself "Windows 10" in ProductName: its builds start at 22000.
+        Dim Build As Integer = CInt(Val(Key.GetValue("CurrentBuildNumber", "0").ToString))
         Key.Close()
         ' Confronto is always True, so each test reduces to "the name contains this text".
         Dim Confronto As Boolean = True
@@ -66,7 +68,7 @@ Module modWindowVersion
         If Confronto = (InStr(VersioneWindowsInstallato, "SERVER 2003") > 0) Then Return enumWindowsVersion.wv_2003Server
 
         If Confronto = (InStr(VersioneWindowsInstallato, "WINDOWS 11") > 0) Then Return enumWindowsVersion.wv_Eleven
-        If Confronto = (InStr(VersioneWindowsInstallato, "WINDOWS 10") > 0) Then Return enumWindowsVersion.wv_Ten
+        If Confronto = (InStr(VersioneWindowsInstallato, "WINDOWS 10") > 0) Then Return If(Build >= 22000, enumWindowsVersion.wv_Eleven, enumWindowsVersion.wv_Ten)
         ' "Windows 8.1" contains "WINDOWS 8", so it also returns wv_Eight.
         If Confronto = (InStr(VersioneWindowsInstallato, "WINDOWS 8") > 0) Then Return enumWindowsVersion.wv_Eight
         If Confronto = (InStr(VersioneWindowsInstallato, "WINDOWS 7") > 0) Then Return enumWindowsVersion.wv_Seven

@@ -21,7 +21,9 @@ Namespace XtremePropertyGrid
         PropertyItemCategory = 4
         propItemCategory = 4
         xtpItemTypeBool = 5
+        propItemBool = 5
         xtpItemTypeColor = 6
+        propItemColor = 6
     End Enum
 
     ''' <summary>Edit: the value can be typed; ComboButton/ListEl: picked from the Constraints; ExpandButton/FolderEl/FileEl: a "..." button raises InplaceButtonDown.</summary>

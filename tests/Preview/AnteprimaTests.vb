@@ -94,6 +94,22 @@ Public Class AnteprimaTests
       Assert.Equal("000002.vds", PaginaMostrata())
    End Sub
 
+   ''' <summary>Windows 11 names itself Windows 10 in ProductName; its build number tells it apart.</summary>
+   <Fact>
+   Public Sub VersioneWindows_UndiciDalBuild()
+      Dim versione As Object
+      Using k = Registry.LocalMachine.CreateSubKey(CHIAVE)
+         k.SetValue("ProductName", "Windows 10 Pro")
+         k.SetValue("CurrentBuildNumber", "22631")
+         Try
+            versione = GetType(frmDocumento).Assembly.GetType("VelviDor.Anteprima.modWindowVersion").GetMethod("GetWindowsVersion").Invoke(Nothing, Nothing)
+         Finally
+            k.DeleteValue("CurrentBuildNumber", False)
+         End Try
+      End Using
+      Assert.Equal("wv_Eleven", versione.ToString())
+   End Sub
+
    ''' <summary>The PDF thread of 003 as Save as PDF starts it after its dialogs: A4, portrait, the three pages.</summary>
    <Fact>
    Public Sub SalvaPdfTrePagine()

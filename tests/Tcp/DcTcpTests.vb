@@ -32,7 +32,7 @@ Public Class DcTcpTests
       End With
       mDcTcp = New DcTcp()
       mDcTcp.Connetti()
-      Assert.Equal("StatoConnessione True True", AttendiEvento())
+      Assert.Equal("StatoConnessione True False", AttendiEvento())
       mServer.AttendiRiga(Function(r) r.StartsWith("utente accettato"))
    End Sub
 
@@ -79,6 +79,8 @@ Public Class DcTcpTests
       Assert.Equal(File.ReadAllBytes(Path.Combine(mCartella, "srv", "doc1", "p1.vds")), File.ReadAllBytes(mPagine(0)))
       Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(mPagine(1)))
       Assert.EndsWith(".vds", mPagine(1))
+      ' The temporary file that gave the page its name is not left behind.
+      Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(mPagine(0)))))
    End Sub
 
    <Fact>

@@ -75,4 +75,21 @@ Public Class WITests
       Assert.Equal("0003.0001.0000.0004", info.InstalledVersion)
    End Sub
 
+   <Fact>
+   Public Sub InstalledProducts_AVersionOfTwoPartsIsListedAsItIs()
+      Dim altro As String = Guid.NewGuid().ToString("B").ToUpper()
+      Dim percorso As String = Path.Combine(Cartella, "Altro.msi")
+      Directory.CreateDirectory(Cartella)
+      File.WriteAllLines(percorso, {"ProductCode=" & altro, "ProductName=Altro", "ProductVersion=2.1", "UpgradeCode=" & Aggiornamento})
+      Try
+         WI.InstallaAggiornamento("Altro", Aggiornamento, percorso)
+         WI.InstallaAggiornamento(Nome, Aggiornamento, Pacchetto("A", "3.1.4"))
+         Dim lista As List(Of WIProductInfo) = WI.GetMWIInstalledProducts()
+         Assert.Equal("2.1", lista.Single(Function(p) p.ProductCode = altro).InstalledVersion)
+         Assert.Equal("0003.0001.0000.0004", lista.Single(Function(p) p.ProductCode = Codice).InstalledVersion)
+      Finally
+         Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Uninstall\" & altro, False)
+      End Try
+   End Sub
+
 End Class
