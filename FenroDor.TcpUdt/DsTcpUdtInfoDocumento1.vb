@@ -200,14 +200,14 @@ Public Class DsTcpUdtInfoDocumento1
    ''' extension, 4-7 the same for the body, 8-11 for the script, 12 pages, 13 destination and 14
    ''' the linked flag. Any extra fields are ignored.
    ''' </summary>
-   Public Function ConvertiDaStringa(ByVal StringaInfoFile1 As String) As Boolean
+   Public Function ConvertiDaStringa(ByVal StringaInfoDocumento1 As String) As Boolean
       Dim arrCampi() As String
       
       ' Fewer than 15 fields or a non-numeric size throw inside the Try and return False, but
       ' fields assigned before the failure keep their new values. An empty string splits into one
       ' empty field and fails at field 0.
       Try
-         arrCampi = Split(StringaInfoFile1, "|")
+         arrCampi = Split(StringaInfoDocumento1, "|")
          mlngDimensioneIntestazione = arrCampi(0)
          mstrNomeIntestazione = arrCampi(1)
          mstrPercorsoIntestazione = arrCampi(2)

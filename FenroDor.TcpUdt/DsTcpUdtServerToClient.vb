@@ -8,7 +8,7 @@ Public Class DsTcpUdtServerToClient
 
     Public ReadOnly Property Richieste() As DsTcpUdtServerQsc
         Get
-            Return Me.mobjRichieste
+            Return mobjRichieste
         End Get
     End Property
 
