@@ -2,8 +2,8 @@
 # Starts Document Client .NET (002, VelviDor.exe) under Mono; where there is no display, under Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
-exe=002_VelviDor/src/bin/Debug/VelviDor.exe
-[ -f "$exe" ] || dotnet build 002_VelviDor/src/VelviDor.vbproj -nologo -v q
+exe=VelviDor/bin/Debug/VelviDor.exe
+[ -f "$exe" ] || dotnet build VelviDor/VelviDor.vbproj -nologo -v q
 export MONO_IOMAP=all
 bash stubs/registry/setup-registry.sh
 if [ -n "${DISPLAY:-}" ]; then exec mono "$exe" "$@"; fi
