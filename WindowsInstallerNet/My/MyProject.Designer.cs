@@ -1,4 +1,4 @@
-// The My.MyProject module whose Application (Info.Title) WI.InstallaAggiornamento reads; it was not among the files.
+// The My.MyProject module whose Application (Info.Title) WI.InstallaAggiornamento reads.
 namespace WindowsInstallerNet.My {
     internal static class MyProject {
         private static MyApplication _application;
