@@ -9,8 +9,8 @@ namespace WindowsInstallerNet
 {
     /// <summary>
     /// Module of static helpers over the Windows Installer COM object. Every public method creates
-    /// its own Installer instance and matches a product on both the display name and the
-    /// UpgradeCode; the name and the code must both be equal, case sensitive, for a product to
+    /// its own Installer instance; each lookup matches a product on both the display name and the
+    /// UpgradeCode, and the name and the code must both be equal, case sensitive, for a product to
     /// count.
     /// </summary>
     [HideModuleName]
@@ -100,7 +100,7 @@ namespace WindowsInstallerNet
                 }
                 ret = string.Empty;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 // Every failure, whether COM creation, a lookup or parsing, is reported as "not
                 // installed" through the empty string.
@@ -153,7 +153,7 @@ namespace WindowsInstallerNet
                 }
                 ret = string.Empty;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 ret = string.Empty;
             }
@@ -235,7 +235,7 @@ namespace WindowsInstallerNet
                 MWI.ApplyPatch(MWIProductSetupSource, null, WindowsInstaller.MsiInstallType.msiInstallTypeDefault, "REINSTALL=ALL REINSTALLMODE=emus");
                 ret = true;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 // A failed copy or patch is returned as false with no message.
                 ret = false;
@@ -295,7 +295,7 @@ namespace WindowsInstallerNet
                 }
                 ret = false;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 ret = false;
             }
@@ -351,7 +351,7 @@ namespace WindowsInstallerNet
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
             }
             return ret;
