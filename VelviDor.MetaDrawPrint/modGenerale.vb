@@ -42,27 +42,27 @@ Module modGenerale
     Public Const pcstEstensioneFilePdf As String = ".pdf"
 
     Public Function NormalizzaNomeDocumento(ByVal NomeDocumento As String) As String
-        Dim mStr As String
+        Dim strNome As String
 
-        mStr = NomeDocumento.Replace("\", "-")
-        mStr = mStr.Replace("/", "-")
-        mStr = mStr.Replace("+", "-")
+        strNome = NomeDocumento.Replace("\", "-")
+        strNome = strNome.Replace("/", "-")
+        strNome = strNome.Replace("+", "-")
         ' Replace with Nothing deletes the character, so "a:b" becomes "ab".
-        mStr = mStr.Replace(":", Nothing)
-        mStr = mStr.Replace("*", Nothing)
-        mStr = mStr.Replace("?", Nothing)
-        mStr = mStr.Replace("""", Nothing)
-        mStr = mStr.Replace("<", Nothing)
-        mStr = mStr.Replace(">", Nothing)
-        mStr = mStr.Replace("|", Nothing)
+        strNome = strNome.Replace(":", Nothing)
+        strNome = strNome.Replace("*", Nothing)
+        strNome = strNome.Replace("?", Nothing)
+        strNome = strNome.Replace("""", Nothing)
+        strNome = strNome.Replace("<", Nothing)
+        strNome = strNome.Replace(">", Nothing)
+        strNome = strNome.Replace("|", Nothing)
 
         ' An empty or all-space result falls back to the localized untitled name; other names keep
         ' their spaces.
-        If (mStr.Trim = String.Empty) Then
-            mStr = pDsLocalize.GetString("str_SenzaNome")
+        If (strNome.Trim = String.Empty) Then
+            strNome = pDsLocalize.GetString("str_SenzaNome")
         End If
 
-        Return mStr
+        Return strNome
 
     End Function
 
