@@ -42,7 +42,7 @@ Partial Class frmSalvaPdf
         Me.lbl_Qualita = New System.Windows.Forms.Label
         Me.cmbDisposizioneVerticale = New System.Windows.Forms.ComboBox
         Me.lbl_DisposizioneVerticale = New System.Windows.Forms.Label
-        Me.cmbDisposizioneOrizzonatale = New System.Windows.Forms.ComboBox
+        Me.cmbDisposizioneOrizzontale = New System.Windows.Forms.ComboBox
         Me.lbl_DisposizioneOrizzontale = New System.Windows.Forms.Label
         Me.chk_MantieniProporzioni = New System.Windows.Forms.CheckBox
         Me.chk_AdattaAllaPagina = New System.Windows.Forms.CheckBox
@@ -81,7 +81,7 @@ Partial Class frmSalvaPdf
         Me.gbImpostazioni.Controls.Add(Me.lbl_Qualita)
         Me.gbImpostazioni.Controls.Add(Me.cmbDisposizioneVerticale)
         Me.gbImpostazioni.Controls.Add(Me.lbl_DisposizioneVerticale)
-        Me.gbImpostazioni.Controls.Add(Me.cmbDisposizioneOrizzonatale)
+        Me.gbImpostazioni.Controls.Add(Me.cmbDisposizioneOrizzontale)
         Me.gbImpostazioni.Controls.Add(Me.lbl_DisposizioneOrizzontale)
         Me.gbImpostazioni.Controls.Add(Me.chk_MantieniProporzioni)
         Me.gbImpostazioni.Controls.Add(Me.chk_AdattaAllaPagina)
@@ -258,14 +258,14 @@ Partial Class frmSalvaPdf
         Me.lbl_DisposizioneVerticale.TabIndex = 14
         Me.lbl_DisposizioneVerticale.Text = "Disposizione verticale"
         '
-        'cmbDisposizioneOrizzonatale
+        'cmbDisposizioneOrizzontale
         '
-        Me.cmbDisposizioneOrizzonatale.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cmbDisposizioneOrizzonatale.FormattingEnabled = True
-        Me.cmbDisposizioneOrizzonatale.Location = New System.Drawing.Point(78, 200)
-        Me.cmbDisposizioneOrizzonatale.Name = "cmbDisposizioneOrizzonatale"
-        Me.cmbDisposizioneOrizzonatale.Size = New System.Drawing.Size(136, 21)
-        Me.cmbDisposizioneOrizzonatale.TabIndex = 13
+        Me.cmbDisposizioneOrizzontale.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbDisposizioneOrizzontale.FormattingEnabled = True
+        Me.cmbDisposizioneOrizzontale.Location = New System.Drawing.Point(78, 200)
+        Me.cmbDisposizioneOrizzontale.Name = "cmbDisposizioneOrizzontale"
+        Me.cmbDisposizioneOrizzontale.Size = New System.Drawing.Size(136, 21)
+        Me.cmbDisposizioneOrizzontale.TabIndex = 13
         '
         'lbl_DisposizioneOrizzontale
         '
@@ -445,7 +445,7 @@ Partial Class frmSalvaPdf
     Friend WithEvents txtLarghezza As System.Windows.Forms.TextBox
     Friend WithEvents cmbDisposizioneVerticale As System.Windows.Forms.ComboBox
     Friend WithEvents lbl_DisposizioneVerticale As System.Windows.Forms.Label
-    Friend WithEvents cmbDisposizioneOrizzonatale As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbDisposizioneOrizzontale As System.Windows.Forms.ComboBox
     Friend WithEvents lbl_DisposizioneOrizzontale As System.Windows.Forms.Label
     Friend WithEvents chk_MantieniProporzioni As System.Windows.Forms.CheckBox
     Friend WithEvents chk_AdattaAllaPagina As System.Windows.Forms.CheckBox

@@ -52,7 +52,7 @@ Public Class frmSalvaPdf
     End Sub
 
     Private Sub CaricaDisposizionePagina()
-        Me.cmbDisposizioneOrizzonatale.DataSource = [Enum].GetValues(GetType(enmDcPdfPosizioneOrizzontale))
+        Me.cmbDisposizioneOrizzontale.DataSource = [Enum].GetValues(GetType(enmDcPdfPosizioneOrizzontale))
         Me.cmbDisposizioneVerticale.DataSource = [Enum].GetValues(GetType(enmDcPdfPosizioneVerticale))
     End Sub
 
@@ -126,7 +126,7 @@ Public Class frmSalvaPdf
     Private Sub ImpostaImpaginazione()
         ' Alignment is only meaningful when the drawing is not stretched: fit on with proportions
         ' off disables both combos, while any other combination enables them.
-        Me.cmbDisposizioneOrizzonatale.Enabled = (Not Me.chk_AdattaAllaPagina.Checked Or Me.chk_MantieniProporzioni.Checked)
+        Me.cmbDisposizioneOrizzontale.Enabled = (Not Me.chk_AdattaAllaPagina.Checked Or Me.chk_MantieniProporzioni.Checked)
         Me.cmbDisposizioneVerticale.Enabled = (Not Me.chk_AdattaAllaPagina.Checked Or Me.chk_MantieniProporzioni.Checked)
     End Sub
 
