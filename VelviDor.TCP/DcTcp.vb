@@ -272,7 +272,7 @@ Public Class DcTcp
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Risposte.Licenza & My.ApplicationSettings.DcSettings.Licenza.ToString)
                                 Case pDsComandiTCP.ServerToClient.Richieste.Versione
                                     mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_InvioVersione
-                                    InviaMessaggio(pDsComandiTCP.ClientToServer.Risposte.Versione & "01.00.01")
+                                    InviaMessaggio(pDsComandiTCP.ClientToServer.Risposte.Versione & pcstVersioneServerTCP)
                                 Case pDsComandiTCP.ServerToClient.Informa.LicenzeInsufficienti
                                     If mTcp.Client.Connected Then
                                         Dim eClient As New SocketAsyncEventArgs
