@@ -214,7 +214,7 @@ Public Class DcTcp
                             If TagComando(mInfoDocumento1.Buffer) = pDsComandiTCP.ServerToClient.Risposte.InfoDocumento1 Then
                                 Dim strTagValue As String = TagValore(mInfoDocumento1.Buffer)
 
-                                'La sequena di valori Ë gi‡ stata verificata in ricezione
+                                'La sequena di valori è già stata verificata in ricezione
                                 'quindi possiamo farne la conversione senza pensarci
                                 mInfoDocumento1.ConvertiDaStringa(strTagValue)
                                 mInfoDocumento1.Buffer = Nothing
@@ -235,7 +235,7 @@ Public Class DcTcp
                             If TagComando(arMessaggi(intCN)) = pDsComandiTCP.ServerToClient.Risposte.InfoFile1 Then
                                 Dim strTagValue As String = TagValore(arMessaggi(intCN))
 
-                                'La sequena di valori Ë gi‡ stata verificata in ricezione
+                                'La sequena di valori è già stata verificata in ricezione
                                 'quindi possiamo farne la conversione senza pensarci
                                 mInfoFile1.ConvertiDaStringa(strTagValue)
                                 sintCurrent = 0
