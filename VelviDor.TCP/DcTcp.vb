@@ -68,9 +68,7 @@ Public Class DcTcp
     Private Sub CallBackDataArrival(ByVal ar As IAsyncResult)
         If mTcp IsNot Nothing Then
             Dim BytesRead As Integer
-            Dim Socket As Socket
             Try
-                Socket = mTcp.Client
                 BytesRead = mTcp.GetStream.EndRead(ar)
                 ' Zero bytes means the server closed the connection normally, which is reported
                 ' without error.
@@ -275,9 +273,6 @@ Public Class DcTcp
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Risposte.Versione & pcstVersioneServerTCP)
                                 Case pDsComandiTCP.ServerToClient.Informa.LicenzeInsufficienti
                                     If mTcp.Client.Connected Then
-                                        Dim eClient As New SocketAsyncEventArgs
-                                        eClient.UserToken = mTcp.Client
-                                        eClient.DisconnectReuseSocket = True
                                         DisconnettiAsync()
                                     End If
                                     ' The message is raised whether or not the socket was still
@@ -285,9 +280,6 @@ Public Class DcTcp
                                     RaiseEvent NotificaMessaggio(strComando, String.Empty)
                                 Case pDsComandiTCP.ServerToClient.Informa.UtenteNonAccettato
                                     If mTcp.Client.Connected Then
-                                        Dim eClient As New SocketAsyncEventArgs
-                                        eClient.UserToken = mTcp.Client
-                                        eClient.DisconnectReuseSocket = True
                                         DisconnettiAsync()
                                     End If
                                     RaiseEvent NotificaMessaggio(strComando, String.Empty)
