@@ -23,9 +23,7 @@ Module TcpIPUTILs
         ' Expects the "address:port" form of an IPv4 endpoint, with element 0 the address and
         ' element 1 the port, both as strings.
         Dim vIpInfo As String() = vAdr.ToString().Split(New Char() {":"c})
-        Dim vAdrInfo As winTCPIPUtils.AddressInfo
-        vAdrInfo = New winTCPIPUtils.AddressInfo(vIpInfo(0), vIpInfo(1))
-        Return vAdrInfo
+        Return New winTCPIPUtils.AddressInfo(vIpInfo(0), vIpInfo(1))
     End Function
     Public Function LocalAddressInfoFromTCPClient(ByVal theClient As TcpClient) As winTCPIPUtils.AddressInfo
         ' Use reflection ... Ugly as hell but works for me ... 
