@@ -260,7 +260,7 @@ Public Class DcTcp
                                     Dim strUtente As String = My.ApplicationSettings.DcSettings.Utente
                                     ' With no configured user, the machine and login names are
                                     ' sent joined by a space, for example "PC01 operatore".
-                                    If strUtente = String.Empty Then strUtente = System.Environment.MachineName.ToString & " " & System.Environment.UserName
+                                    If strUtente = String.Empty Then strUtente = System.Environment.MachineName & " " & System.Environment.UserName
                                     InviaMessaggio(pDsComandiTCP.ClientToServer.Risposte.Utente & strUtente)
                                 Case pDsComandiTCP.ServerToClient.Richieste.MacAddress
                                     mAttivita.Codice = DcTcpAttività.enmDcTcpConnessioneAttivita.dctca_InvioMacAddress
