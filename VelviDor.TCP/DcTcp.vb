@@ -383,9 +383,9 @@ Public Class DcTcp
         IndirizzoRemoto = My.ApplicationSettings.DcSettings.IndirizzoRemoto
         PortaRemota = My.ApplicationSettings.DcSettings.PortaRemota
         Try
-            Dim itmrAsyncConnect As IAsyncResult = mTcp.BeginConnect(IndirizzoRemoto, PortaRemota, AddressOf CallBackConnection, Nothing)
+            Dim arAsyncConnect As IAsyncResult = mTcp.BeginConnect(IndirizzoRemoto, PortaRemota, AddressOf CallBackConnection, Nothing)
             ' Blocks the caller for up to 5000 ms while the connect completes.
-            If Not itmrAsyncConnect.AsyncWaitHandle.WaitOne(5000, False) Then
+            If Not arAsyncConnect.AsyncWaitHandle.WaitOne(5000, False) Then
                 tmrPing.Enabled = False
                 RaiseEvent StatoConnessione(False, True)
             End If
