@@ -59,42 +59,42 @@ Public Class frmOpzioni
     ''' </summary>
     Private Sub SaveSetting()
         With Me.mSettingsPuriDaMostrare
-            .Utente = CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_Utente).Value)
+            .Utente = CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_Utente).Value)
             ' Yes/No items hold the localized display text. That text is mapped back to the
             ' DsLocalizeCommonSiNo value before the conversion to Boolean.
-            .EseguiConAvvioWindows = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EseguiConAvvioWindows).Value.ToString(), _
+            .EseguiConAvvioWindows = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EseguiConAvvioWindows).Value.ToString(), _
                                                                     GetType(DsLocalize.DsLocalizeCommonSiNo)))
-            .AvvioIconizzato = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato).Value.ToString(), _
+            .AvvioIconizzato = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato).Value.ToString(), _
                                                               GetType(DsLocalize.DsLocalizeCommonSiNo)))
             ' The update items are in the grid only with web update on (see LoadLayout).
             If My.ApplicationSettings.DcSettings.AttivaWebUpdate Then
-                .URLAggiornamenti = modGenerale.NormalizzaURL(CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti).Value))
-                .InstallaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti).Value.ToString(), _
+                .URLAggiornamenti = modGenerale.NormalizzaURL(CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti).Value))
+                .InstallaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti).Value.ToString(), _
                                                                         GetType(DsLocalize.DsLocalizeCommonSiNo)))
-                .NotificaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti).Value.ToString(), _
+                .NotificaAggiornamenti = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti).Value.ToString(), _
                                                                         GetType(DsLocalize.DsLocalizeCommonSiNo)))
             End If
-            .PercorsoLavoro = modGenerale.NormalizzaPercorso(CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PercorsoLavoro).Value))
-            .FinestraDocumentoZoomModalita = CShort(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_ZoomModalita).Value.ToString(), _
+            .PercorsoLavoro = modGenerale.NormalizzaPercorso(CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PercorsoLavoro).Value))
+            .FinestraDocumentoZoomModalita = CShort(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_ZoomModalita).Value.ToString(), _
                                                                              GetType(DsLocalize.DsLocalizeZoomModalita)))
             ' CShort cannot overflow here, because ValidateValue has already held width and height
             ' to 30..95.
-            .FinestraDocumentoLarghezza = CShort(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Larghezza).Value)
-            .FinestraDocumentoAltezza = CShort(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Altezza).Value)
+            .FinestraDocumentoLarghezza = CShort(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Larghezza).Value)
+            .FinestraDocumentoAltezza = CShort(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Altezza).Value)
 
-            .IndirizzoRemoto = CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoRemoto).Value)
-            .PortaRemota = CInt(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaRemota).Value)
-            .IndirizzoLocale = CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoLocale).Value)
-            .PortaLocale = CInt(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaLocale).Value)
+            .IndirizzoRemoto = CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoRemoto).Value)
+            .PortaRemota = CInt(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaRemota).Value)
+            .IndirizzoLocale = CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoLocale).Value)
+            .PortaLocale = CInt(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaLocale).Value)
 
             'Anteprima
-            .DsNetPreviewServerUrl = CStr(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_DsNetPreviewServerUrl).Value)
+            .DsNetPreviewServerUrl = CStr(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_DsNetPreviewServerUrl).Value)
 
-            .InviaDocumento = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InviaDocumento).Value.ToString(), _
+            .InviaDocumento = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InviaDocumento).Value.ToString(), _
                                                              GetType(DsLocalize.DsLocalizeCommonSiNo)))
-            .EmulaFronteRetro = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EmulaFronteRetro).Value.ToString(), _
+            .EmulaFronteRetro = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EmulaFronteRetro).Value.ToString(), _
                                                                GetType(DsLocalize.DsLocalizeCommonSiNo)))
-            .UsaCompressione = CBool(pDsLocalize.GetEnumValue(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UsaCompressione).Value.ToString(), _
+            .UsaCompressione = CBool(pDsLocalize.GetEnumValue(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UsaCompressione).Value.ToString(), _
                                                               GetType(DsLocalize.DsLocalizeCommonSiNo)))
 
             ' URLAggiornamenti is normalised first, and only then tested for emptiness, so a blank
@@ -161,68 +161,68 @@ Public Class frmOpzioni
             .VariableItemsHeight = True
 
             'Opzioni generali 
-            Dim pgiGenerali As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Generale)
+            Dim pgiGenerali As PropertyGridItem = modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Generale)
             ' With Expandable off, the category cannot be collapsed, so its items stay visible.
             pgiGenerali.Expandable = False
-            modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_Utente, Me.mSettingsPuriDaMostrare.Utente)
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EseguiConAvvioWindows, _
+            modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_Utente, Me.mSettingsPuriDaMostrare.Utente)
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EseguiConAvvioWindows, _
                                            CType(If(Me.mSettingsPuriDaMostrare.EseguiConAvvioWindows, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato, _
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_AvvioIconizzato, _
                                            CType(If(Me.mSettingsPuriDaMostrare.AvvioIconizzato, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
 
             'Opzioni aggiornamenti
             If (My.ApplicationSettings.DcSettings.AttivaWebUpdate) Then
-                Dim pgiAggiornamenti As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Aggiornamenti)
+                Dim pgiAggiornamenti As PropertyGridItem = modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Aggiornamenti)
                 pgiAggiornamenti.Expandable = False
-                modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti, Me.mSettingsPuriDaMostrare.URLAggiornamenti)
-                modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti, _
+                modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_URLAggiornamenti, Me.mSettingsPuriDaMostrare.URLAggiornamenti)
+                modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InstallaAggiornamenti, _
                                                CType(If(Me.mSettingsPuriDaMostrare.InstallaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
-                modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti, _
+                modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_NotificaAggiornamenti, _
                                                CType(If(Me.mSettingsPuriDaMostrare.NotificaAggiornamenti, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
             End If
 
             'Opzioni percorsi
-            Dim pgiPercorsi As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Percorsi)
+            Dim pgiPercorsi As PropertyGridItem = modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Percorsi)
             pgiPercorsi.Expandable = False
-            modProperyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PercorsoLavoro, Me.mSettingsPuriDaMostrare.PercorsoLavoro)
+            modPropertyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PercorsoLavoro, Me.mSettingsPuriDaMostrare.PercorsoLavoro)
 
             ' Opzioni anteprima
-            Dim pgiAnteprima As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Anteprima)
+            Dim pgiAnteprima As PropertyGridItem = modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Anteprima)
             pgiAnteprima.Expandable = False
 
-            Dim pgiDimensioniFinestra As PropertyGridItem = modProperyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_DimensioniFinestra)
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_ZoomModalita, _
+            Dim pgiDimensioniFinestra As PropertyGridItem = modPropertyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_DimensioniFinestra)
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_ZoomModalita, _
                                            CType(Me.mSettingsPuriDaMostrare.FinestraDocumentoZoomModalita, DsLocalize.DsLocalizeZoomModalita))
-            modProperyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Larghezza, Me.mSettingsPuriDaMostrare.FinestraDocumentoLarghezza)
-            modProperyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Altezza, Me.mSettingsPuriDaMostrare.FinestraDocumentoAltezza)
+            modPropertyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Larghezza, Me.mSettingsPuriDaMostrare.FinestraDocumentoLarghezza)
+            modPropertyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Altezza, Me.mSettingsPuriDaMostrare.FinestraDocumentoAltezza)
 
-            Dim pgiConnessioneRemota As PropertyGridItem = modProperyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_Connessione)
-            modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoRemoto, Me.mSettingsPuriDaMostrare.IndirizzoRemoto)
-            modProperyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaRemota, Me.mSettingsPuriDaMostrare.PortaRemota)
+            Dim pgiConnessioneRemota As PropertyGridItem = modPropertyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_Connessione)
+            modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoRemoto, Me.mSettingsPuriDaMostrare.IndirizzoRemoto)
+            modPropertyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaRemota, Me.mSettingsPuriDaMostrare.PortaRemota)
             ' The local address and port stay hidden but still have to be added, because
             ' SaveSetting reads them back from the grid and writes them to the settings.
-            modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoLocale, Me.mSettingsPuriDaMostrare.IndirizzoLocale).Hidden = True
-            modProperyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaLocale, Me.mSettingsPuriDaMostrare.PortaLocale).Hidden = True
+            modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_IndirizzoLocale, Me.mSettingsPuriDaMostrare.IndirizzoLocale).Hidden = True
+            modPropertyGrid.AddPropertyNumber(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_PortaLocale, Me.mSettingsPuriDaMostrare.PortaLocale).Hidden = True
 
-            Dim ProprietaDsNetPreviewServerUrl As PropertyGridItem = modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_DsNetPreviewServerUrl, Me.mSettingsPuriDaMostrare.DsNetPreviewServerUrl)
+            Dim ProprietaDsNetPreviewServerUrl As PropertyGridItem = modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_DsNetPreviewServerUrl, Me.mSettingsPuriDaMostrare.DsNetPreviewServerUrl)
             ' Appends an example server address to the item's help text.
             ProprietaDsNetPreviewServerUrl.Description = ProprietaDsNetPreviewServerUrl.Description & vbNewLine & "http://nomeserverdsmt"
 
-            Dim pgiOpzioni As PropertyGridItem = modProperyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_Opzioni)
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InviaDocumento, _
+            Dim pgiOpzioni As PropertyGridItem = modPropertyGrid.AddSubCategory(pgiAnteprima, enmDcOptionPropertyCategories.dcopc_Opzioni)
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_InviaDocumento, _
                                            CType(If(Me.mSettingsPuriDaMostrare.InviaDocumento, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EmulaFronteRetro, _
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_EmulaFronteRetro, _
                                            CType(If(Me.mSettingsPuriDaMostrare.EmulaFronteRetro, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
-            modProperyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UsaCompressione, _
+            modPropertyGrid.AddPropertyList(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UsaCompressione, _
                                            CType(If(Me.mSettingsPuriDaMostrare.UsaCompressione, DsLocalize.DsLocalizeCommonSiNo.dslcyn_Si, DsLocalize.DsLocalizeCommonSiNo.dslcyn_No), DsLocalize.DsLocalizeCommonSiNo))
 
             'populate the PropertyGrid with the information about the system
 
             'Sistema
-            Dim PgcSistema As PropertyGridItem = modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Sistema)
+            Dim PgcSistema As PropertyGridItem = modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Sistema)
             ' The format gives days, hours, minutes and seconds with literal suffixes. For
             ' example, an uptime of 1.02:03:04 shows as "1g 2h 3m 4s".
-            Dim PropUpTimeExt As PropertyGridItem = modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UpTime, _
+            Dim PropUpTimeExt As PropertyGridItem = modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionPropertyProperties.dcopp_UpTime, _
                                                                                      ts.ToString("d'g 'h'h 'm'm 's's'"))
             PropUpTimeExt.ReadOnly = True
             ' The description adds the long form of the same time, for example "1 giorni, 2 ore, 3

@@ -1,5 +1,5 @@
 Imports XtremePropertyGrid
-Imports VelviDor.modProperyGrid
+Imports VelviDor.modPropertyGrid
 Imports System.Windows.Forms
 Public Class frmOpzioniHds
 
@@ -39,13 +39,13 @@ Public Class frmOpzioniHds
         ' Writes into the object imported in LoadLayout, so fields the grid does not show keep
         ' their imported values. Load must have run first, otherwise the field is Nothing.
         With mSettingsPuriDaMostrare
-            .RHdsUtente = modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Utente).Value
+            .RHdsUtente = modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Utente).Value
             ' Folder values pass through NormalizzaPercorso, while the user name is stored as
             ' entered.
-            .RHdsPercorsoPubblicazione = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione).Value)
-            .RHdsPercorsoFileStampantiBradaren = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren).Value)
-            .RHdsPercorso0 = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso0).Value)
-            .RHdsPercorso1 = NormalizzaPercorso(modProperyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1).Value)
+            .RHdsPercorsoPubblicazione = NormalizzaPercorso(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione).Value)
+            .RHdsPercorsoFileStampantiBradaren = NormalizzaPercorso(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren).Value)
+            .RHdsPercorso0 = NormalizzaPercorso(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso0).Value)
+            .RHdsPercorso1 = NormalizzaPercorso(modPropertyGrid.GetProperty(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1).Value)
             My.SettingsManager.ExportXmlSettings(mSettingsPuriDaMostrare)
         End With
 
@@ -82,20 +82,20 @@ Public Class frmOpzioniHds
 
             .VariableItemsHeight = True
 
-            With modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Generale)
+            With modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Generale)
                 .Expandable = False
             End With
 
-            modProperyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Utente, mSettingsPuriDaMostrare.RHdsUtente)
+            modPropertyGrid.AddPropertyString(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Utente, mSettingsPuriDaMostrare.RHdsUtente)
 
-            With modProperyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Percorsi)
+            With modPropertyGrid.AddCategory(AxPropertyGrid, enmDcOptionPropertyCategories.dcopc_Percorsi)
                 .Expandable = False
             End With
 
-            modProperyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione, mSettingsPuriDaMostrare.RHdsPercorsoPubblicazione)
-            modProperyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren, mSettingsPuriDaMostrare.RHdsPercorsoFileStampantiBradaren)
-            modProperyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso0, mSettingsPuriDaMostrare.RHdsPercorso0)
-            modProperyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1, mSettingsPuriDaMostrare.RHdsPercorso1)
+            modPropertyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione, mSettingsPuriDaMostrare.RHdsPercorsoPubblicazione)
+            modPropertyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren, mSettingsPuriDaMostrare.RHdsPercorsoFileStampantiBradaren)
+            modPropertyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso0, mSettingsPuriDaMostrare.RHdsPercorso0)
+            modPropertyGrid.AddPropertyFolder(AxPropertyGrid, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1, mSettingsPuriDaMostrare.RHdsPercorso1)
             ' Closes the update opened by BeginUpdate with the same context; the grid is filled
             ' between the two calls.
             .EndUpdate(Context)

@@ -5,7 +5,7 @@ Imports XtremePropertyGrid
 Imports FenroDorLocalize
 
 
-Module modProperyGrid
+Module modPropertyGrid
 
 #Region "Metodi e funzioni"
 

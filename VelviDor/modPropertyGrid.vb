@@ -1,4 +1,4 @@
-Module modProperyGrid
+Module modPropertyGrid
 
 #Region "Categorie"
 
