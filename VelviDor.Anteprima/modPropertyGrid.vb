@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports XtremePropertyGrid
 
-Imports FenroDorLocalize
+Imports FenroDor.Localize
 
 
 Module modPropertyGrid
