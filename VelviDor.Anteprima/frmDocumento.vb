@@ -12,7 +12,7 @@ Imports DsNetDocumenti
 Public Class frmDocumento
     Private Enum enmPagina
         pPrima
-        pPrecendente
+        pPrecedente
         pSuccessiva
         pUltima
         pSpecificata
@@ -425,7 +425,7 @@ Public Class frmDocumento
                 Case enmToolsID.tid_Pagina_Corrente
                     Me.mfrmMiniature.RecuperaPaginaDaTesto(CObj(e.control).Text.ToString)
                 Case enmToolsID.tid_Pagina_Precedente
-                    Me.VisualizzaPagina(enmPagina.pPrecendente)
+                    Me.VisualizzaPagina(enmPagina.pPrecedente)
                 Case enmToolsID.tid_Pagina_Successiva
                     Me.VisualizzaPagina(enmPagina.pSuccessiva)
 
@@ -518,7 +518,7 @@ Public Class frmDocumento
                     End If
 
 
-                ElseIf Pagina = enmPagina.pPrecendente Then
+                ElseIf Pagina = enmPagina.pPrecedente Then
 
                     'ottiene la pagina selezionata
                     If .SelectedItem IsNot Nothing Then
@@ -1167,7 +1167,7 @@ ErrExit:
 
         If Me.mfrmMiniature.lvwPagine.SelectedItem IsNot Nothing Then
             If intDeltaScrolling > 0 AndAlso Me.mfrmMiniature.lvwPagine.SelectedItem.Index > 1 Then
-                Me.VisualizzaPagina(enmPagina.pPrecendente)
+                Me.VisualizzaPagina(enmPagina.pPrecedente)
                 With Me.MetaDrawPro
                     ' After going back, the view jumps to the bottom of the previous page so
                     ' reading continues upward.
