@@ -398,8 +398,8 @@ Public Class frmDocumento
             'Visualizzazione delle forme invisibili
             .ShowInvisible = False
             'Griglia
-            .GridWidth = 29
-            .GridHeight = 50
+            .GridWidth = pcstGrigliaLarghezza
+            .GridHeight = pcstGrigliaAltezza
             'Annullamento
             .UndoLevels = 0
             .Current = MetaDrawPro_Creazione.mdObjNewRect
