@@ -131,8 +131,8 @@ Module modPropertyGrid
         ' [Enum].GetValues returns the members ordered by their underlying number, not in
         ' declaration order, with negative numbers after the positive ones. Members sharing a
         ' number give the same name from ToString, so the same entry appears twice.
-        For Each _mColor As Object In [Enum].GetValues(Value.GetType)
-          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & _mColor.ToString))
+        For Each I As Object In [Enum].GetValues(Value.GetType)
+          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & I.ToString))
         Next
       End With
     End With
@@ -212,8 +212,8 @@ Module modPropertyGrid
       ' and not typed.
       .Flags = XtremePropertyGrid.PropertyItemFlags.xtpItemHasComboButton
       With .Constraints
-        For Each _mColor As Object In [Enum].GetValues(Value.GetType)
-          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & _mColor.ToString))
+        For Each I As Object In [Enum].GetValues(Value.GetType)
+          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & I.ToString))
         Next
       End With
     End With
@@ -229,10 +229,10 @@ Module modPropertyGrid
       .Id = Title.GetType().GetField("value__").GetValue(Title)
       .Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
       With .Constraints
-        For Each _mColor As Object In [Enum].GetValues(Value.GetType)
+        For Each I As Object In [Enum].GetValues(Value.GetType)
           ' Each option carries its enum number as constraint data, so the chosen option maps back
           ' to a member by number rather than by its localized label.
-          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & _mColor.ToString), CInt(_mColor.GetType().GetField("value__").GetValue(_mColor)))
+          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & I.ToString), CInt(I.GetType().GetField("value__").GetValue(I)))
         Next
       End With
     End With
@@ -267,8 +267,8 @@ Module modPropertyGrid
       .Id = Title.GetType().GetField("value__").GetValue(Title)
       .Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
       With .Constraints
-        For Each _mColor As Object In [Enum].GetValues(Value.GetType)
-          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & _mColor.ToString), CInt(_mColor.GetType().GetField("value__").GetValue(_mColor)))
+        For Each I As Object In [Enum].GetValues(Value.GetType)
+          .Add(pDsLocalize.GetString(Value.GetType.Name & "_" & I.ToString), CInt(I.GetType().GetField("value__").GetValue(I)))
         Next
       End With
     End With
@@ -287,8 +287,8 @@ Module modPropertyGrid
       .Description = pDsLocalize.GetDescription(Title.GetType.Name & "_" & Title.ToString)
       .Flags = XtremePropertyGrid.PropertyItemFlags.xtpItemHasComboButton
       With .Constraints
-        For Each _mColor As Object In [Enum].GetValues(Value.GetType)
-          .Add(pDsLocalize.GetString(_mColor.ToString), CInt(_mColor.GetType().GetField("value__").GetValue(_mColor)))
+        For Each I As Object In [Enum].GetValues(Value.GetType)
+          .Add(pDsLocalize.GetString(I.ToString), CInt(I.GetType().GetField("value__").GetValue(I)))
         Next
       End With
     End With
