@@ -104,10 +104,6 @@ Module modCommandBar
 
     End Enum
     ''' <summary>
-    ''' Each modifier uses its own bit, so modifiers combine without clashing. Shift Or Control
-    ''' is 12, and all three together are 28.
-    ''' </summary>
-    ''' <summary>
     ''' Positions of the bars in the command bars collection: 1 is the menu bar, 2 the preview
     ''' toolbar with the servers combo, 3 the remote HDS toolbar.
     ''' </summary>
@@ -115,6 +111,10 @@ Module modCommandBar
         ccb_Connetti = 2
         ccb_Strumenti = 3
     End Enum
+    ''' <summary>
+    ''' Each modifier uses its own bit, so modifiers combine without clashing. Shift Or Control
+    ''' is 12, and all three together are 28.
+    ''' </summary>
     Public Enum enmShortCutKeyFunction
         None = 0
         Shift = 4
