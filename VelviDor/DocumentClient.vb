@@ -332,23 +332,23 @@ Partial Public Class DocumentClient
 #End Region
 
 #Region "TCP events"
-    Private Sub mTCP_AggiornamentoTraffico(ByteRicevuti As UInteger, ByteInviati As UInteger) Handles mDcTcp.AggiornamentoTraffico
+    Private Sub mDcTcp_AggiornamentoTraffico(ByteRicevuti As UInteger, ByteInviati As UInteger) Handles mDcTcp.AggiornamentoTraffico
         BeginInvoke(New UiAggiornamentoTraffico(AddressOf AggiornamentoTraffico), ByteRicevuti, ByteInviati)
     End Sub
 
-    Private Sub mTCP_FineRicezioneDocumento(IdDocumento As String, DocumentoDuplicato As Boolean, DocumentoVuoto As Boolean) Handles mDcTcp.FineRicezioneDocumento
+    Private Sub mDcTcp_FineRicezioneDocumento(IdDocumento As String, DocumentoDuplicato As Boolean, DocumentoVuoto As Boolean) Handles mDcTcp.FineRicezioneDocumento
         BeginInvoke(New UiFineRicezioneDocumento(AddressOf FineRicezioneDocumento), IdDocumento, DocumentoDuplicato, DocumentoVuoto)
     End Sub
 
-    Private Sub mTCP_InizioRicezioneDocumento(IdDocumento As String, NomeFileIntestazione As String) Handles mDcTcp.InizioRicezioneDocumento
+    Private Sub mDcTcp_InizioRicezioneDocumento(IdDocumento As String, NomeFileIntestazione As String) Handles mDcTcp.InizioRicezioneDocumento
         BeginInvoke(New UiInizioRicezioneDocumento(AddressOf InizioRicezioneDocumento), IdDocumento, NomeFileIntestazione)
     End Sub
 
-    Private Sub mTCP_NotificaMessaggio(Messaggio As String, Valore As String) Handles mDcTcp.NotificaMessaggio
+    Private Sub mDcTcp_NotificaMessaggio(Messaggio As String, Valore As String) Handles mDcTcp.NotificaMessaggio
         BeginInvoke(New UiNotificaMessaggio(AddressOf NotificaMessaggio), Messaggio, Valore)
     End Sub
 
-    Private Sub mTCP_PaginaRicevuta(IdDocumento As String, NomeFilePagina As String) Handles mDcTcp.PaginaRicevuta
+    Private Sub mDcTcp_PaginaRicevuta(IdDocumento As String, NomeFilePagina As String) Handles mDcTcp.PaginaRicevuta
         ' Only the last four characters decide the type, compared case-sensitively; other
         ' extensions are ignored.
         If Strings.Right(NomeFilePagina, 4) = ".vds" Then
@@ -358,7 +358,7 @@ Partial Public Class DocumentClient
         End If
     End Sub
 
-    Private Sub mTCP_StatoConnessione(Connesso As Boolean, Errore As Boolean) Handles mDcTcp.StatoConnessione
+    Private Sub mDcTcp_StatoConnessione(Connesso As Boolean, Errore As Boolean) Handles mDcTcp.StatoConnessione
         BeginInvoke(New UiStatoConnessione(AddressOf StatoConnessione), Connesso, mDcTcp.NomeServer, If(Connesso, mDcTcp.Porta, String.Empty), Errore)
 
         ' The route is confirmed only on connection; the address and port are read from the live

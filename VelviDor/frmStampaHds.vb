@@ -7,11 +7,11 @@ Public Class frmStampaHds
     ''' <summary>
     ''' The form disposes itself once closed, so the same instance cannot be shown again.
     ''' </summary>
-    Private Sub frmOpzioniHds_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmStampaHds_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MyBase.Dispose()
     End Sub
 
-    Private Sub frmOpzioniHds_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmStampaHds_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Localize()
         LoadLayout()
         ' This leaves room below the grid for the button row.

@@ -348,11 +348,11 @@ Public Class frmWebUpdate
 
 #Region "Notifica Aggiornamenti"
     Private WithEvents mapAggiornamentoDisponibile As FenroDor.AlertPopup.AlertPopup
-    Private Sub apAggiornamentoDisponibile_ButtonLeftClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mapAggiornamentoDisponibile.ButtonLeftClick
+    Private Sub mapAggiornamentoDisponibile_ButtonLeftClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mapAggiornamentoDisponibile.ButtonLeftClick
         mapAggiornamentoDisponibile.Hide()
         DownloadUpdate()
     End Sub
-    Private Sub apAggiornamentoDisponibile_ButtonRightClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mapAggiornamentoDisponibile.ButtonRightClick
+    Private Sub mapAggiornamentoDisponibile_ButtonRightClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mapAggiornamentoDisponibile.ButtonRightClick
         mapAggiornamentoDisponibile.Hide()
     End Sub
 #End Region
