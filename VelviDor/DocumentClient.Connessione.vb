@@ -244,7 +244,7 @@ Partial Public Class DocumentClient
     ''' <summary>
     ''' The instant message from the hub, shown like the one that arrives over TCP.
     ''' </summary>
-    Private Sub MostraMessaggioSegneteticoUI(ByVal Messaggio As String)
+    Private Sub MostraMessaggioIstantaneoUI(ByVal Messaggio As String)
         FenroDor.AlertPopup.AlertPopup.NewDcPopup.ShowDcPopup(Messaggio, pDsLocalize.GetUI("Ok"))
     End Sub
 

@@ -113,7 +113,7 @@ Partial Public Class DocumentClient
                     BeginInvoke(New UiStatoConnessioneUtenteAccettato(AddressOf StatoConnessioneUtenteAccettato), payloadWelcome)
 
                 Case "%$ISC_MESSAGGIOISTANTANEO="
-                    BeginInvoke(New Action(Sub() MostraMessaggioSegneteticoUI(PayloadRaw.Data.ToString())))
+                    BeginInvoke(New Action(Sub() MostraMessaggioIstantaneoUI(PayloadRaw.Data.ToString())))
             End Select
         Catch ex As Exception
             pDsLog.EventoLog("mSignalRManager_NotificaMessaggio> Exception", ex)

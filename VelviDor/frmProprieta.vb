@@ -83,12 +83,12 @@ Public Class frmProprieta
   ''' Records which layout the grid currently holds. Nessuno is 0, the field's initial value, so the
   ''' first load builds the layout.
   ''' </summary>
-  Public Enum enmLayoutProperietaVisualizzato
+  Public Enum enmLayoutProprietaVisualizzato
     Nessuno
     DocAnteprima
   End Enum
 
-  Private menmLayoutVisualizzato As enmLayoutProperietaVisualizzato
+  Private menmLayoutVisualizzato As enmLayoutProprietaVisualizzato
   ''' <summary>
   ''' Id of the last document loaded into the grid, compared on each timer tick.
   ''' </summary>
@@ -118,7 +118,7 @@ Public Class frmProprieta
   ''' Writes the document's XML values into the preview layout, building that layout first when the
   ''' grid holds another one or none.
   ''' </summary>
-  Private Sub CaricaProprietaDocAnterpima(ByRef DocAnterpima As DsDocAnteprima)
+  Private Sub CaricaProprietaDocAnteprima(ByRef DocAnteprima As DsDocAnteprima)
     Dim xmlDocProprieta As XmlDocument = New XmlDocument
     Dim xmlElementRadice As XmlElement
     Dim xmlElementStampa As XmlElement
@@ -127,12 +127,12 @@ Public Class frmProprieta
 
     ' The layout is built only when the grid does not already hold the preview layout. Otherwise
     ' the existing items are reused and only their values are overwritten.
-    If menmLayoutVisualizzato <> enmLayoutProperietaVisualizzato.DocAnteprima Then CaricaLayoutDocAnteprima()
+    If menmLayoutVisualizzato <> enmLayoutProprietaVisualizzato.DocAnteprima Then CaricaLayoutDocAnteprima()
 
     xmlDocProprieta.PreserveWhitespace = True
     ' Whitespace is preserved so values such as control-code strings keep their leading and
     ' trailing spaces in InnerText.
-    xmlDocProprieta.LoadXml(DocAnterpima.Xml)
+    xmlDocProprieta.LoadXml(DocAnteprima.Xml)
 
     ' ChildNodes(0) is taken as the root element. Whitespace, a declaration or a comment before
     ' the root would come first and fail the conversion to XmlElement.
@@ -149,7 +149,7 @@ Public Class frmProprieta
       Dim xpgiSpecifiche, xpgiLingua, xpgiIntestazione, xpgiTipo, xpgiErrore, xpgiBloccato, xpgiFileIntestazione As XtremePropertyGrid.PropertyGridItem
       Dim xpgiFileCorpo, xpgiFileScript As XtremePropertyGrid.PropertyGridItem
       Dim xpgiCatalogoOrigine, xpgiAttivazione, xpgiDisattivazione As XtremePropertyGrid.PropertyGridItem
-      Dim xpgiCoda, xpgiStampaProrpieta, xpgiDimensione, xpgiOrientamento, xpgiAlimentazione, xpgiFascicolazione, xpgiFronteRetro As XtremePropertyGrid.PropertyGridItem
+      Dim xpgiCoda, xpgiStampaProprieta, xpgiDimensione, xpgiOrientamento, xpgiAlimentazione, xpgiFascicolazione, xpgiFronteRetro As XtremePropertyGrid.PropertyGridItem
       Dim lngChildProprieta As Integer
 
       ' Redraw stays locked while all values are written, so the grid repaints once at the end.
@@ -360,14 +360,14 @@ Public Class frmProprieta
 
 
       ' The second category holds print settings read from Stampa itself, not from Proprieta.
-      xpgiStampaProrpieta = .Categories(2)
+      xpgiStampaProprieta = .Categories(2)
 
       lngChildProprieta = 0
 
       ' Print category order: 1 Numero, 2 Stampante, 3 Copie, 4 Dimensione, 5 Orientamento, 6
       ' Alimentazione, 7 Fascicolazione, 8 FronteRetro. The first three use literal indices but
       ' still advance the counter, so it reaches 4 at Dimensione.
-      With xpgiStampaProrpieta.Childs
+      With xpgiStampaProprieta.Childs
         lngChildProprieta = lngChildProprieta + 1
         .Item(1).Value = xmlElementStampa.SelectSingleNode("Numero").InnerText
 
@@ -452,7 +452,7 @@ Public Class frmProprieta
     End With
 
     mstrUltimoIdDocumento = String.Empty
-    menmLayoutVisualizzato = enmLayoutProperietaVisualizzato.Nessuno
+    menmLayoutVisualizzato = enmLayoutProprietaVisualizzato.Nessuno
   End Sub
   ''' <summary>
   ''' Builds the empty, read-only preview layout. The order of the AddChildItem calls defines the
@@ -642,7 +642,7 @@ Public Class frmProprieta
     End With
 
     ' Recorded last, after the grid is complete, so later loads skip rebuilding the layout.
-    menmLayoutVisualizzato = enmLayoutProperietaVisualizzato.DocAnteprima
+    menmLayoutVisualizzato = enmLayoutProprietaVisualizzato.DocAnteprima
   End Sub
   Private Sub tmrAggiorna_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrAggiorna.Tick
     Dim DocAnteprima As DsDocAnteprima
@@ -659,7 +659,7 @@ Public Class frmProprieta
       ' the stored Id, so after it the next document loads even if its Id is the same.
       If mstrUltimoIdDocumento <> DocAnteprima.Proprieta.Id Then
         mstrUltimoIdDocumento = DocAnteprima.Proprieta.Id
-        Call CaricaProprietaDocAnterpima(DocAnteprima)
+        Call CaricaProprietaDocAnteprima(DocAnteprima)
         ' The reference is dropped only after a load, so afterwards Oggetto returns Nothing until
         ' it is set again. When the Id matched, the object is kept.
         mDocumento = Nothing

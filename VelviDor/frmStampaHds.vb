@@ -364,9 +364,9 @@ Public Class frmStampaHds
                 ' Printer capabilities are read from the document's printer only when bln holds.
                 ' Otherwise they are read with an empty printer name.
                 If bln Then
-                    ConfiguraProperietaStampante(mstrStampanteDocumento)
+                    ConfiguraProprietaStampante(mstrStampanteDocumento)
                 Else
-                    ConfiguraProperietaStampante(String.Empty)
+                    ConfiguraProprietaStampante(String.Empty)
                 End If
 
                 Finally
@@ -401,11 +401,11 @@ Public Class frmStampaHds
     ''' The dialog result OK comes from the button's DialogResult set in the designer.
     ''' </summary>
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        Dim lngLanguge As Integer
+        Dim intLingua As Integer
         Dim intI As Integer
         ' The Default member (0) and the "strPredefinito" entry leave each sheet its own value; the
         ' others are written the way LoadLayout reads them (enum members shifted back by one).
-        lngLanguge = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Lingua, GetType(enmDcPrintHdsLingua)) - 1
+        intLingua = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Lingua, GetType(enmDcPrintHdsLingua)) - 1
         Dim intDimensione As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Dimensione, GetType(enmDcPrintHdsDimensione))
         Dim intOrientamento As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Orientamento, GetType(enmDcPrintHdsOrientamento))
         Dim intIntestazione As Integer = ValoreScelto(enmDcPrintHdsPropertyProperties.dcphpp_Intestazione, GetType(enmDcPrintHdsIntestazione))
@@ -435,7 +435,7 @@ Public Class frmStampaHds
                 If intCopie > 0 Then .WriteIniString(strFileIni, "Stampa", "Copie", intCopie.ToString)
                 If intIntestazione > 0 Then .WriteIniString(strFileIni, "Proprieta", "TipoIntestazione", (intIntestazione - 1).ToString)
                 If intOttimizza > 0 Then .WriteIniString(strFileIni, "Proprieta", "OttimizzaFoglio", If(intOttimizza = enmDcPrintHdsComboYesNo.dcphcyn_Si, "1", "0"))
-                If lngLanguge >= 0 Then .WriteIniString(strFileIni, "Proprieta", "Lingua", lngLanguge.ToString)
+                If intLingua >= 0 Then .WriteIniString(strFileIni, "Proprieta", "Lingua", intLingua.ToString)
                 For Each voce As enmDcPrintHdsPropertyProperties In {enmDcPrintHdsPropertyProperties.dcphpp_Sigla, enmDcPrintHdsPropertyProperties.dcphpp_Ditta, enmDcPrintHdsPropertyProperties.dcphpp_Suddivisione}
                     Dim strValore As String = Convert.ToString(GetProperty(AxPropertyGrid, voce).Value)
                     If strValore <> pDsLocalize.GetString("strPredefinito") Then .WriteIniString(strFileIni, "Proprieta", voce.ToString.Substring(7), strValore)
@@ -481,7 +481,7 @@ Public Class frmStampaHds
     Private Sub AggiungiListaStampanti(ByVal strStampantePredefinita As String, ByVal strNumeroStampantePredefinita As String)
         Dim prpStampante As XtremePropertyGrid.PropertyGridItem = AddPropertyEnum(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante, String.Empty)
         ' Without a configured path the printer item keeps no entries, and CaricaListaVassoi and
-        ' ConfiguraProperietaStampante also do nothing.
+        ' ConfiguraProprietaStampante also do nothing.
         If My.ApplicationSettings.DcSettings.RHdsPercorsoFileStampantiBradaren <> Nothing Then
             Dim strSezione As String = "Stampanti"
             Dim strFileIni As String
@@ -581,7 +581,7 @@ Public Class frmStampaHds
 
         End If
     End Sub
-    Private Sub ConfiguraProperietaStampante(ByVal strStampante As String)
+    Private Sub ConfiguraProprietaStampante(ByVal strStampante As String)
         Dim m_DsFileIni As New DsNetFileIni.DsFileIniClass
 
         If My.ApplicationSettings.DcSettings.RHdsPercorsoFileStampantiBradaren <> Nothing Then
@@ -610,7 +610,7 @@ Public Class frmStampaHds
             ' Value minus one is the column of mstrStampanti that was filled at the same list
             ' position in AggiungiListaStampanti.
             CaricaListaVassoi(mstrStampanti(1, Integer.Parse(e.item.Value.ToString()) - 1))
-            ConfiguraProperietaStampante(mstrStampanti(1, Integer.Parse(e.item.Value.ToString()) - 1))
+            ConfiguraProprietaStampante(mstrStampanti(1, Integer.Parse(e.item.Value.ToString()) - 1))
             AxPropertyGrid.Refresh()
         End If
     End Sub

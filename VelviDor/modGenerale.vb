@@ -162,7 +162,7 @@ Module modGenerale
 
 End Module
 
-Module modActivatePreviusInstance
+Module modActivatePreviousInstance
     ''' <summary>
     ''' Members without a value count on from the previous one, so SW_SHOWMINIMIZED is 2, SW_SHOW is
     ''' 5, SW_RESTORE is 9 and SW_FORCEMINIMIZE is 11. The explicit values keep the aliases on the
