@@ -149,10 +149,10 @@ Partial Public Class DocumentClient
                 Dim response As HttpResponseMessage = Await client.GetAsync(cUrl)
 
                 If response.IsSuccessStatusCode Then
-                    Dim cName As String = Await response.Content.ReadAsStringAsync()
+                    Dim cJson As String = Await response.Content.ReadAsStringAsync()
                     ' A body of "null" deserializes to Nothing, so the Count check throws and the
                     ' Catch below handles it, leaving the combo unchanged.
-                    mListaServerCompleta = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of String))(cName)
+                    mListaServerCompleta = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of String))(cJson)
 
                     ' An empty list leaves the combo's visibility as it was.
                     If mListaServerCompleta.Count > 0 Then

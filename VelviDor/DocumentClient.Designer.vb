@@ -255,8 +255,8 @@ Partial Public Class DocumentClient
     End Sub
 
     Private Sub CaricaListaDcNetServer()
-        Dim config As CommandBarComboBox = CType(xcbMain(enmCommandBars.ccb_Connetti).FindControl(XTPControlType.xtpControlComboBox, enmToolsID.tid_VelviDor_Combo_DcNetServers), CommandBarComboBox)
-        config.Clear()
+        Dim cbcServer As CommandBarComboBox = CType(xcbMain(enmCommandBars.ccb_Connetti).FindControl(XTPControlType.xtpControlComboBox, enmToolsID.tid_VelviDor_Combo_DcNetServers), CommandBarComboBox)
+        cbcServer.Clear()
         Try
 
             Dim myXmlFile As String = My.ApplicationSettings.DcSettings.DirectorySetup & "\" & "dsnetservers.xml"
@@ -266,21 +266,21 @@ Partial Public Class DocumentClient
             ' skipped.
             Dim RootNode As XmlNode = myXml.ChildNodes.Item(myXml.ChildNodes.Count - 1)
             For Each nodo As XmlNode In RootNode.ChildNodes
-                config.AddItem(nodo.Name)
+                cbcServer.AddItem(nodo.Name)
             Next
             ' The server combo is shown only if the file loaded and parsed. Any failure hides it.
-            config.Visible = True
+            cbcServer.Visible = True
         Catch ex As Exception
-            config.Visible = False
+            cbcServer.Visible = False
         End Try
     End Sub
 
     Private Sub ConnettiDsNet()
-        Dim Config As CommandBarComboBox = CType(xcbMain(enmCommandBars.ccb_Connetti).FindControl(XTPControlType.xtpControlComboBox, enmToolsID.tid_VelviDor_Combo_DcNetServers), CommandBarComboBox)
+        Dim cbcServer As CommandBarComboBox = CType(xcbMain(enmCommandBars.ccb_Connetti).FindControl(XTPControlType.xtpControlComboBox, enmToolsID.tid_VelviDor_Combo_DcNetServers), CommandBarComboBox)
         Dim myXmlFile As String = My.ApplicationSettings.DcSettings.DirectorySetup & "\" & "dsnetservers.xml"
         ' With no server list, the combo text itself is used as the preview server URL.
         If Not IO.File.Exists(myXmlFile) Then
-            My.ApplicationSettings.DcSettings.DsNetPreviewServerUrl = Config.Text
+            My.ApplicationSettings.DcSettings.DsNetPreviewServerUrl = cbcServer.Text
             Call ConnettiFenroDor()
             Exit Sub
         End If
@@ -289,7 +289,7 @@ Partial Public Class DocumentClient
             Call myXml.Load(myXmlFile)
             Dim RootNode As XmlNode = myXml.ChildNodes.Item(myXml.ChildNodes.Count - 1)
             For Each nodo As XmlNode In RootNode.ChildNodes
-                If nodo.Name = Config.Text Then
+                If nodo.Name = cbcServer.Text Then
                     ' An entry needs a non-empty Ip and a non-zero Port. A missing attribute or a
                     ' non-numeric Port throws into the empty Catch, and the stored address is left
                     ' unchanged.

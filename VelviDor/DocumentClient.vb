@@ -84,9 +84,9 @@ Partial Public Class DocumentClient
             ' for a document with no open form is dropped without logging.
             Dim Doc As frmDocumento = TrovaFormDocumento(payloadInfoFile.DocId)
             If Doc IsNot Nothing Then
-                Dim VdsFileInizio = PercorsoInDirectoryDocumenti(payloadInfoFile.DocId, payloadInfoFile.NomeFile)
-                If VdsFileInizio IsNot Nothing Then
-                    Invoke(New Action(Sub() Doc.NuovoFileVettoriale(VdsFileInizio)))
+                Dim VdsFilePagina = PercorsoInDirectoryDocumenti(payloadInfoFile.DocId, payloadInfoFile.NomeFile)
+                If VdsFilePagina IsNot Nothing Then
+                    Invoke(New Action(Sub() Doc.NuovoFileVettoriale(VdsFilePagina)))
                 Else
                     pDsLog.EventoLog("mSignalRManager_PaginaRicevuta> Percorso pagina esterno alla directory documenti", FenroDor.Log.enmTipoEvento.Warning)
                 End If

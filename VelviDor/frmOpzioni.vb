@@ -265,7 +265,7 @@ Public Class frmOpzioni
     End Sub
 
     Private Function ValidateValue(ByVal PropertyItem As PropertyGridItem, ByVal newValue As String) As Boolean
-        Dim returnValue As Boolean
+        Dim blnErrore As Boolean
 
         '// Check for the properties that require numeric values
         Dim PropertyId As enmDcOptionPropertyProperties = CType(PropertyItem.Id, enmDcOptionPropertyProperties)
@@ -276,20 +276,20 @@ Public Class frmOpzioni
                 ' here, even if it exists. An empty value is accepted.
                 If newValue.Length >= 2 AndAlso newValue.ToString.Substring(0, 2) = "\\" Then
                     MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_PercorsoLocaleObbligatorio), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    returnValue = True
+                    blnErrore = True
                 Else
                     Try
                         ' Only a folder that already exists is accepted. A path that makes
                         ' GetDirectoryInfo throw shows the exception text and counts as invalid.
                         If My.Computer.FileSystem.GetDirectoryInfo(newValue).Exists Then
-                            returnValue = False
+                            blnErrore = False
                         Else
                             MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_PercorsoInesistente), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            returnValue = True
+                            blnErrore = True
                         End If
                     Catch ex As Exception
                         MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        returnValue = True
+                        blnErrore = True
                     End Try
                 End If
             Case enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Larghezza, enmDcOptionPropertyProperties.dcopp_FinestraDocumento_Altezza
@@ -301,23 +301,23 @@ Public Class frmOpzioni
                     Dim iValue As Integer = Convert.ToInt16(newValue)
                     If iValue < 30 Or iValue > 95 Then
                         MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_ValoriFuoriIntervallo, "30", "95"), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        returnValue = True
+                        blnErrore = True
                     End If
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    returnValue = True
+                    blnErrore = True
                 End Try
             Case enmDcOptionPropertyProperties.dcopp_DsNetPreviewServerUrl
                 If Not String.IsNullOrEmpty(newValue) Then
                     Dim serverUri As Uri = Nothing
-                    returnValue = Not Uri.TryCreate(newValue, UriKind.Absolute, serverUri) OrElse (serverUri.Scheme <> Uri.UriSchemeHttp AndAlso serverUri.Scheme <> Uri.UriSchemeHttps)
-                    If returnValue Then
+                    blnErrore = Not Uri.TryCreate(newValue, UriKind.Absolute, serverUri) OrElse (serverUri.Scheme <> Uri.UriSchemeHttp AndAlso serverUri.Scheme <> Uri.UriSchemeHttps)
+                    If blnErrore Then
                         MessageBox.Show("Indirizzo del server DsNetPreview non valido", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End If
         End Select
 
-        Return Not returnValue
+        Return Not blnErrore
     End Function
 
     ''' <summary>

@@ -138,9 +138,9 @@ Public Class frmOpzioniHds
     ''' Verifica la validità del valore appena inserito
     ''' </summary>
     Private Function ValidateValue(ByVal PropertyItem As XtremePropertyGrid.PropertyGridItem, ByVal newValue As String) As Boolean
-        ' Tornare is an error flag, set True on failure; the function returns its negation, so
+        ' blnErrore is an error flag, set True on failure; the function returns its negation, so
         ' True means the value is accepted.
-        Dim Tornare As Boolean
+        Dim blnErrore As Boolean
 
         Select Case CType(PropertyItem.Id, enmDcOptionHdsPropertyProperties)
             Case enmDcOptionHdsPropertyProperties.dcohpp_Percorso0, enmDcOptionHdsPropertyProperties.dcohpp_Percorso1, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoPubblicazione, enmDcOptionHdsPropertyProperties.dcohpp_PercorsoFileStampantiBradaren
@@ -153,19 +153,19 @@ Public Class frmOpzioniHds
                         With My.Computer.FileSystem.GetDirectoryInfo(newValue)
                             If .Exists = False Then
                                 MessageBox.Show(pDsLocalize.GetString(FenroDor.Localize.DsLocalize.DsLocalizeCommonError.dslcme_PercorsoInesistente), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Tornare = True
+                                blnErrore = True
                             Else
-                                Tornare = False
+                                blnErrore = False
                             End If
                         End With
                     Catch eErr As Exception
                         MessageBox.Show(eErr.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        Tornare = True
+                        blnErrore = True
                     End Try
 
                 End If
         End Select
-        Return Not Tornare
+        Return Not blnErrore
     End Function
 #End Region
 

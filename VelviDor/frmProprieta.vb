@@ -439,16 +439,16 @@ Public Class frmProprieta
   ''' rebuilds the layout and reloads even if its Id matches the previous one.
   ''' </summary>
   Public Sub PulisciLayout()
-    Dim lngUniqueID As XtremePropertyGrid.PropertyGridUpdateContext
+    Dim pgc As XtremePropertyGrid.PropertyGridUpdateContext
 
     With xpgProprieta
       ' BeginUpdate returns a context that must be handed back to EndUpdate. Each BeginUpdate in
       ' this class is paired with one EndUpdate.
-      lngUniqueID = .BeginUpdate
+      pgc = .BeginUpdate
 
       .Categories.Clear()
 
-      .EndUpdate(lngUniqueID)
+      .EndUpdate(pgc)
     End With
 
     mstrUltimoIdDocumento = String.Empty
@@ -459,10 +459,10 @@ Public Class frmProprieta
   ''' positions the loader writes to, so both methods must change together.
   ''' </summary>
   Private Sub CaricaLayoutDocAnteprima()
-    Dim lngUniqueID As XtremePropertyGrid.PropertyGridUpdateContext
+    Dim pgc As XtremePropertyGrid.PropertyGridUpdateContext
 
     With xpgProprieta
-      lngUniqueID = .BeginUpdate
+      pgc = .BeginUpdate
 
       ' Clearing first keeps a rebuild from appending a second copy of both categories.
       .Categories.Clear()
@@ -638,7 +638,7 @@ Public Class frmProprieta
         End With
       End With
 
-      .EndUpdate(lngUniqueID)
+      .EndUpdate(pgc)
     End With
 
     ' Recorded last, after the grid is complete, so later loads skip rebuilding the layout.

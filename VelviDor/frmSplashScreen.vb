@@ -15,16 +15,16 @@ Public Class frmSplashScreen
 
     Private Sub frmSplashScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim ciAttuale As CultureInfo = CultureInfo.InvariantCulture
+        Dim ciInvariante As CultureInfo = CultureInfo.InvariantCulture
         Dim dtmOra As DateTime = Now
         Dim dtmInizioPrimavera, dtmInizioEstate, dtmInizioAutunno, dtmInizioInverno As DateTime
         Dim imgSfondo As Bitmap
 
         ' The invariant culture makes the month-first text parse the same under any user locale.
-        dtmInizioPrimavera = DateTime.Parse("03/21/" & Format(dtmOra.Year, "####"), ciAttuale)
-        dtmInizioEstate = DateTime.Parse("06/21/" & Format(dtmOra.Year, "####"), ciAttuale)
-        dtmInizioAutunno = DateTime.Parse("09/23/" & Format(dtmOra.Year, "####"), ciAttuale)
-        dtmInizioInverno = DateTime.Parse("12/22/" & Format(dtmOra.Year, "####"), ciAttuale)
+        dtmInizioPrimavera = DateTime.Parse("03/21/" & Format(dtmOra.Year, "####"), ciInvariante)
+        dtmInizioEstate = DateTime.Parse("06/21/" & Format(dtmOra.Year, "####"), ciInvariante)
+        dtmInizioAutunno = DateTime.Parse("09/23/" & Format(dtmOra.Year, "####"), ciInvariante)
+        dtmInizioInverno = DateTime.Parse("12/22/" & Format(dtmOra.Year, "####"), ciInvariante)
         imgSfondo = My.Resources.Inverno_VelviDor_Sfondo_256
 
         ' Checks run in order and a later match wins, so holiday windows override seasons. Before
