@@ -5,15 +5,15 @@ Partial Public Class DocumentClient
 #Region "Gestione DockingPane"
     Public Sub ApplyVisualTheme()
         Dim cmbp As XtremeCommandBars.CommandBarPopup
-        Dim etid1 As enmToolsID
-        Dim etid2 As enmToolsID
+        Dim etidTema As enmToolsID
+        Dim etidIcone As enmToolsID
 
-        ' A theme not listed here leaves etid1 at its default and leaves the tab, pane, report and
+        ' A theme not listed here leaves etidTema at its default and leaves the tab, pane, report and
         ' grid styles unchanged. Only the command bars take the new theme.
         Select Case My.ApplicationSettings.DcSettings.UI_VisualTheme
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeNativeWinXP
-                etid1 = enmToolsID.tid_ToolBar_Theme_NativeWinXp
+                etidTema = enmToolsID.tid_ToolBar_Theme_NativeWinXp
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPageFlat
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeNativeWinXP
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnFlat
@@ -21,7 +21,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeNativeWinXP
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeOffice2000
-                etid1 = enmToolsID.tid_ToolBar_Theme_Office2000
+                etidTema = enmToolsID.tid_ToolBar_Theme_Office2000
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPageFlat
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeGrippered
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnShaded
@@ -29,7 +29,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeSimple
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeOfficeXP
-                etid1 = enmToolsID.tid_ToolBar_Theme_OfficeXp
+                etidTema = enmToolsID.tid_ToolBar_Theme_OfficeXp
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPageFlat
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeOffice
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnShaded
@@ -37,7 +37,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeOfficeXP
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeOffice2003
-                etid1 = enmToolsID.tid_ToolBar_Theme_Office2003
+                etidTema = enmToolsID.tid_ToolBar_Theme_Office2003
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPage2003
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeOffice2003
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnOffice2003
@@ -45,7 +45,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeOffice2003
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeOffice2007
-                etid1 = enmToolsID.tid_ToolBar_Theme_Office2007
+                etidTema = enmToolsID.tid_ToolBar_Theme_Office2007
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPage2007
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeOffice2007
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnOffice2007
@@ -53,7 +53,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeOffice2007
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeRibbon
-                etid1 = enmToolsID.tid_ToolBar_Theme_Ribbon
+                etidTema = enmToolsID.tid_ToolBar_Theme_Ribbon
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPage2007
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeOffice2007
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnOffice2007
@@ -61,7 +61,7 @@ Partial Public Class DocumentClient
                 frmProprieta.xpgProprieta.VisualTheme = XtremePropertyGrid.XTPPropertyGridVisualTheme.xtpGridThemeOffice2007
 
             Case XtremeCommandBars.XTPVisualTheme.xtpThemeWhidbey
-                etid1 = enmToolsID.tid_ToolBar_Theme_Whidbey
+                etidTema = enmToolsID.tid_ToolBar_Theme_Whidbey
                 xtcView.Appearance = XtremeSuiteControls.XTPTabAppearanceStyle.xtpTabAppearancePropertyPageFlat
                 xdpMain.VisualTheme = XtremeDockingPane.VisualTheme.ThemeWhidbey
                 xrpDocumenti.PaintManager.ColumnStyle = XtremeReportControl.XTPReportColumnStyle.xtpColumnOffice2003
@@ -71,14 +71,14 @@ Partial Public Class DocumentClient
         End Select
 
         ' Only 16, 24 and 32 map to a menu entry. Any other size is still applied to the bars, but
-        ' etid2 keeps its default, so no icon entry may appear checked.
+        ' etidIcone keeps its default, so no icon entry may appear checked.
         Select Case My.ApplicationSettings.DcSettings.UI_IconSize
             Case 16
-                etid2 = enmToolsID.tid_ToolBar_Icone_Piccole
+                etidIcone = enmToolsID.tid_ToolBar_Icone_Piccole
             Case 24
-                etid2 = enmToolsID.tid_ToolBar_Icone_Normali
+                etidIcone = enmToolsID.tid_ToolBar_Icone_Normali
             Case 32
-                etid2 = enmToolsID.tid_ToolBar_Icone_Grandi
+                etidIcone = enmToolsID.tid_ToolBar_Icone_Grandi
         End Select
 
         With xcbMain
@@ -90,16 +90,16 @@ Partial Public Class DocumentClient
             ' tema
             cmbp = .FindControl(XtremeCommandBars.XTPControlType.xtpControlPopup, enmToolsID.tid_ToolBar_Theme, False, True)
             ' FindControl must find the popup; cmbp is used without a check. Exactly one entry
-            ' ends up checked, the one whose Id equals etid1.
+            ' ends up checked, the one whose Id equals etidTema.
             For Each cbc As XtremeCommandBars.CommandBarControl In cmbp.CommandBar.Controls
-                cbc.Checked = (cbc.Id = CInt(etid1))
+                cbc.Checked = (cbc.Id = CInt(etidTema))
             Next
             cmbp = Nothing
 
             ' icone
             cmbp = .FindControl(XtremeCommandBars.XTPControlType.xtpControlPopup, enmToolsID.tid_ToolBar_Icone, False, True)
             For Each cbc As XtremeCommandBars.CommandBarControl In cmbp.CommandBar.Controls
-                cbc.Checked = (cbc.Id = CInt(etid2))
+                cbc.Checked = (cbc.Id = CInt(etidIcone))
             Next
             cmbp = Nothing
 
@@ -459,10 +459,10 @@ Partial Public Class DocumentClient
 
             If cbcSel.Id = enmToolsID.tid_VelviDor_Combo_DcNetServers Then
 
-                Dim im = CType(cbcSel, XtremeCommandBars.CommandBarComboBox)
+                Dim cbcCombo = CType(cbcSel, XtremeCommandBars.CommandBarComboBox)
 
                 If e.keyCode = Keys.Enter Then
-                    Dim selUrl = im.Text.Trim()
+                    Dim selUrl = cbcCombo.Text.Trim()
                     ' Enter confirms a server only when the trimmed text exactly matches an entry
                     ' of the full list. Otherwise the previous selection stays. Either way no
                     ' filtering runs.
@@ -480,8 +480,8 @@ Partial Public Class DocumentClient
                 End If
 
                 ' Costruisco la stringa nuova simulando l'evento
-                ' In questa fase temporaneo non possiamo usare im.Text perché potrebbe non essere ancora state aggiornata.
-                Dim currentText As String = im.Text
+                ' In questa fase temporaneo non possiamo usare cbcCombo.Text perché potrebbe non essere ancora state aggiornata.
+                Dim currentText As String = cbcCombo.Text
 
                 ' KeyDown fires before the combo text changes, so the new text is rebuilt here
                 ' from the key. Backspace always drops the last character, wherever the caret is.
@@ -516,11 +516,11 @@ Partial Public Class DocumentClient
                 ' An empty criteria restores every server in its original order, not sorted.
                 If String.IsNullOrEmpty(searchCriteria) Then
                     ' Se la stringa cercata è vuota, ripopolo con tutti gli URL
-                    im.Clear()
+                    cbcCombo.Clear()
                     For Each fullUrl In mListaServerCompleta
-                        im.AddItem(fullUrl)
+                        cbcCombo.AddItem(fullUrl)
                     Next
-                    im.Text = ""
+                    cbcCombo.Text = ""
                     xcbMain.Refresh()
                     Return
                 End If
@@ -532,13 +532,13 @@ Partial Public Class DocumentClient
                     .ToList()
 
                 ' 5. AGGIORNAMENTO UI: Ripopolare il controllo con l'ordinamento
-                im.Clear()
+                cbcCombo.Clear()
                 For Each fullUrl In filteredAndSortedUrls
-                    im.AddItem(fullUrl)
+                    cbcCombo.AddItem(fullUrl)
                 Next
 
                 ' Garantisce il mantenimento del testo digitato 
-                im.Text = currentText
+                cbcCombo.Text = currentText
                 xcbMain.Refresh()
 
                 Return

@@ -205,26 +205,26 @@ Partial Public Class DocumentClient
                                     OkFiltroOK = True
                                 End If
                                 If OkFiltroOK Then
-                                    Dim tr1 As ReportRecord = xrcAddRecord(xrpFileHdsRemoti.Records, Nothing)
-                                    Call xrcAddItemText(tr1, fifile.Name, 0, fifile.FullName, "%s")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Id"), 0, Nothing, "%s")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Utente"), 0, Nothing, "%s")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Descrizione"), 0, Nothing, "%s")
+                                    Dim xrcr As ReportRecord = xrcAddRecord(xrpFileHdsRemoti.Records, Nothing)
+                                    Call xrcAddItemText(xrcr, fifile.Name, 0, fifile.FullName, "%s")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Id"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Utente"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Descrizione"), 0, Nothing, "%s")
                                     ' The cell shows the full date and time, while GroupCaption
                                     ' holds only the day. For example, all jobs from 2024/03/05
                                     ' fall under one group row.
-                                    xrcAddItemDate(tr1, dsnetfileini.ReadIniDate(fifile.FullName, NodoMyHds, "Data"), "%a %d/%m/%Y  %H:%M").GroupCaption = Format(dsnetfileini.ReadIniDate(fifile.FullName, NodoMyHds, "Data"), "yyyy/MM/dd")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Sigla"), 0, Nothing, "%s")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Ditta"), 0, Nothing, "%s")
-                                    Call xrcAddItemText(tr1, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Suddivisione"), 0, Nothing, "%s")
-                                    Call xrcAddItemText(tr1, DescrizioneLingua(dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Lingua")), 0, Nothing, "%s")
+                                    xrcAddItemDate(xrcr, dsnetfileini.ReadIniDate(fifile.FullName, NodoMyHds, "Data"), "%a %d/%m/%Y  %H:%M").GroupCaption = Format(dsnetfileini.ReadIniDate(fifile.FullName, NodoMyHds, "Data"), "yyyy/MM/dd")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Sigla"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Ditta"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Suddivisione"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, DescrizioneLingua(dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Lingua")), 0, Nothing, "%s")
 
                                     ' This must come after all "Proprieta" reads. The next file
                                     ' switches it back at the top of the loop.
                                     NodoMyHds = "Stampa"
                                     ' The print number is padded to two digits, so number 3 on
                                     ' printer "P1" becomes "03) P1".
-                                    Call xrcAddItemText(tr1, Format(dsnetfileini.ReadIniNumber(fifile.FullName, NodoMyHds, "Numero"), "00") & ") " & dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Stampante"), 0, Nothing, "%s")
+                                    Call xrcAddItemText(xrcr, Format(dsnetfileini.ReadIniNumber(fifile.FullName, NodoMyHds, "Numero"), "00") & ") " & dsnetfileini.ReadIniString(fifile.FullName, NodoMyHds, "Stampante"), 0, Nothing, "%s")
                                 End If
 
                             Next
