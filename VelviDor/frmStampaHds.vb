@@ -109,27 +109,27 @@ Public Class frmStampaHds
 
 	Private Sub LoadLayout()
         Try
-            Dim blnStampanteUguale As Boolean = False
-            Dim blnSiglaUguale As Boolean = False
-            Dim blnDditaUguale As Boolean = False
-            Dim blnSuddivisioneUguale As Boolean = False
-            Dim blnLinguaUguali As Boolean = False
+            Dim blnStampanteDiversa As Boolean = False
+            Dim blnSiglaDiversa As Boolean = False
+            Dim blnDittaDiversa As Boolean = False
+            Dim blnSuddivisioneDiversa As Boolean = False
+            Dim blnLinguaDiversa As Boolean = False
 
-            Dim blnOrientamentoUguali As Boolean = False
+            Dim blnOrientamentoDiverso As Boolean = False
 
-            Dim blnDimensioneUguali As Boolean = False
+            Dim blnDimensioneDiversa As Boolean = False
 
-            Dim blnAlimentazioneUguali As Boolean = False
+            Dim blnAlimentazioneDiversa As Boolean = False
 
-            Dim blnIntestazioneUguali As Boolean = False
+            Dim blnIntestazioneDiversa As Boolean = False
 
-            Dim blnFronteRetroUguali As Boolean = False
+            Dim blnFronteRetroDiverso As Boolean = False
 
-            Dim blnPinzaturaUguali As Boolean = False
+            Dim blnPinzaturaDiversa As Boolean = False
 
-            Dim blnCopieUguali As Boolean = False
+            Dim blnCopieDiverse As Boolean = False
 
-            Dim blnOttimizzaPaginaUguali As Boolean = False
+            Dim blnOttimizzaPaginaDiversa As Boolean = False
 
             Dim strSigla As String
             Dim strDitta As String
@@ -199,7 +199,7 @@ Public Class frmStampaHds
             intLanguage = CInt(pDsLocalize.GetEnumValue(strLingua, GetType(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradarenShort))) + 1
             ' The first sheet is the reference. The loop starts at 0, so it compares that sheet
             ' with itself too, and each flag turns True as soon as any sheet differs from the
-            ' first. Despite the names, a True flag here means the sheets disagree.
+            ' first. A True flag means the sheets disagree.
             For intI = 0 To mstrFilesHds.Length - 1
                 strFileIni = mstrFilesHds(intI)
                 strSezione = "Proprieta"
@@ -219,24 +219,24 @@ Public Class frmStampaHds
                 intLocalCopie = m_DsFileIni.ReadIniNumber(strFileIni, strSezione, "Copie", 1)
                 intLocalLingua = CInt(pDsLocalize.GetEnumValue(strLocalLingua, GetType(FenroDor.Localize.DsLocalize.DsLocalizeLinguaBradarenShort))) + 1
 
-                If strSigla <> strLocalSigla Then blnSiglaUguale = True
-                If strDitta <> strLocalDitta Then blnDditaUguale = True
-                If strSuddivisione <> strLocalSuddivisione Then blnSuddivisioneUguale = True
-                If intLanguage <> intLocalLingua Then blnLinguaUguali = True
-                If intTipoIntestazione <> intLocalTipoIntestazione Then blnIntestazioneUguali = True
-                If intOttimizzaFoglio <> intLocalOttimizzaFoglio Then blnOttimizzaPaginaUguali = True
+                If strSigla <> strLocalSigla Then blnSiglaDiversa = True
+                If strDitta <> strLocalDitta Then blnDittaDiversa = True
+                If strSuddivisione <> strLocalSuddivisione Then blnSuddivisioneDiversa = True
+                If intLanguage <> intLocalLingua Then blnLinguaDiversa = True
+                If intTipoIntestazione <> intLocalTipoIntestazione Then blnIntestazioneDiversa = True
+                If intOttimizzaFoglio <> intLocalOttimizzaFoglio Then blnOttimizzaPaginaDiversa = True
                 ' Tray values belong to a printer, so sheets that name different printers also
                 ' count as disagreeing on the tray.
                 If strStampante <> strLocalStampante Then
-                    blnStampanteUguale = True
-                    blnAlimentazioneUguali = True
+                    blnStampanteDiversa = True
+                    blnAlimentazioneDiversa = True
                 End If
-                If intAlimentazione <> intLocalAlimentazione Then blnAlimentazioneUguali = True
-                If intOrientamento <> intLocalOrientamento Then blnOrientamentoUguali = True
-                If intDimensione <> intLocalDimensione Then blnDimensioneUguali = True
-                If intFronteRetro <> intLocalFronteRetro Then blnFronteRetroUguali = True
-                If intPinzatura <> intLocalPinzatura Then blnPinzaturaUguali = True
-                If intCopie <> intLocalCopie Then blnCopieUguali = True
+                If intAlimentazione <> intLocalAlimentazione Then blnAlimentazioneDiversa = True
+                If intOrientamento <> intLocalOrientamento Then blnOrientamentoDiverso = True
+                If intDimensione <> intLocalDimensione Then blnDimensioneDiversa = True
+                If intFronteRetro <> intLocalFronteRetro Then blnFronteRetroDiverso = True
+                If intPinzatura <> intLocalPinzatura Then blnPinzaturaDiversa = True
+                If intCopie <> intLocalCopie Then blnCopieDiverse = True
             Next
             If Integer.TryParse(strLingua, intLingua) Then
                 Select Case intLingua
@@ -270,7 +270,7 @@ Public Class frmStampaHds
 
                 ' The printer is preselected only when all sheets name the same one. An empty name
                 ' matches no list entry.
-                If Not blnStampanteUguale Then
+                If Not blnStampanteDiversa Then
                     mstrStampanteDocumento = m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Stampante", "")
                 Else
                     mstrStampanteDocumento = String.Empty
@@ -280,7 +280,7 @@ Public Class frmStampaHds
                 ' entry of the list is selected.
                 bln = (Integer.Parse(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value.ToString()) - 1) >= 0
                 'Aggiungo il vassoio di stampa
-                If blnAlimentazioneUguali = False AndAlso bln <> False Then
+                If blnAlimentazioneDiversa = False AndAlso bln <> False Then
                     Dim strAlimentazione As String = m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Alimentazione", "")
 
                     Dim prpItem As XtremePropertyGrid.PropertyGridItem = AddPropertyEnum(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Vassoio, String.Empty)
@@ -295,26 +295,26 @@ Public Class frmStampaHds
                 End If
                 ' Each value on which the sheets disagree is replaced by the enum's Default
                 ' member, 0, and is shown that way.
-                If blnDimensioneUguali Then
+                If blnDimensioneDiversa Then
 					intDimensione = enmDcPrintHdsDimensione.dcphd_Default
                 End If
 
-                If blnOrientamentoUguali Then
+                If blnOrientamentoDiverso Then
                     intOrientamento = enmDcPrintHdsOrientamento.dcpho_Default
                 End If
 
-                If blnIntestazioneUguali Then
+                If blnIntestazioneDiversa Then
                     intTipoIntestazione = enmDcPrintHdsIntestazione.dcphi_Default
                 End If
 
-                If blnFronteRetroUguali Then
+                If blnFronteRetroDiverso Then
                     intFronteRetro = enmDcPrintHdsFronteRetro.dcphfr_Default
                 End If
 
-                If blnPinzaturaUguali Then
+                If blnPinzaturaDiversa Then
                     intPinzatura = enmDcPrintHdsComboYesNo.dcphcyn_Default
                 End If
-                If blnOttimizzaPaginaUguali Then
+                If blnOttimizzaPaginaDiversa Then
                     intOttimizzaFoglio = enmDcPrintHdsComboYesNo.dcphcyn_Default
                 End If
 
@@ -324,7 +324,7 @@ Public Class frmStampaHds
                 AddPropertyList(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_FronteRetro, intFronteRetro)
                 AddPropertyList(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Pinzatura, intPinzatura)
                 AddPropertyList(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_OttimizzaPagina, intOttimizzaFoglio)
-                If Not blnCopieUguali Then
+                If Not blnCopieDiverse Then
                     AddPropertyNumber(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Copie, intCopie)
                 Else
                     ' When the sheets disagree on copies, a combo offers the default placeholder
@@ -335,14 +335,14 @@ Public Class frmStampaHds
 
                 ' When all sheets share the value, it is offered and preselected next to the
                 ' placeholder. Otherwise only the placeholder is offered.
-                If Not blnSiglaUguale Then
+                If Not blnSiglaDiversa Then
                     Dim strarr() As String = {"strPredefinito", m_DsFileIni.ReadIniString(mstrFilesHds(0), "Proprieta", "Sigla", "")}
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Sigla, strarr(1), strarr)
                 Else
                     Dim strarr() As String = {"strPredefinito"}
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Sigla, strarr(0), strarr)
                 End If
-                If Not blnDditaUguale Then
+                If Not blnDittaDiversa Then
                     Dim strarr() As String = {"strPredefinito", m_DsFileIni.ReadIniString(mstrFilesHds(0), "Proprieta", "Ditta", "")}
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Ditta, strarr(1), strarr)
                 Else
@@ -350,14 +350,14 @@ Public Class frmStampaHds
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Ditta, strarr(0), strarr)
 
                 End If
-                If Not blnSuddivisioneUguale Then
+                If Not blnSuddivisioneDiversa Then
                     Dim strarr() As String = {"strPredefinito", m_DsFileIni.ReadIniString(mstrFilesHds(0), "Proprieta", "Suddivisione", "")}
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Suddivisione, strarr(1), strarr)
                 Else
                     Dim strarr() As String = {"strPredefinito"}
                     AddPropertyCombo(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Suddivisione, strarr(0), strarr)
                 End If
-                If blnLinguaUguali Then
+                If blnLinguaDiversa Then
 					intLanguage = enmDcPrintHdsLingua.dcphl_Default
                 End If
                 AddPropertyList(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Lingua, intLanguage)
