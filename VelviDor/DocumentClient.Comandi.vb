@@ -493,7 +493,7 @@ Partial Public Class DocumentClient
                 ElseIf e.keyCode = Keys.Delete Then
                     ' Delete
                     currentText = ""
-                ElseIf e.keyCode >= 32 Then
+                ElseIf e.keyCode >= Keys.Space Then
                     ' Caratteri normali: letters and digits are their own key codes; the numeric pad and
                     ' the punctuation of an address (the Oem keys, US names) are not.
                     Dim NewChar As String = Chr(e.keyCode).ToString()

@@ -367,11 +367,11 @@ Partial Public Class DocumentClient
     ''' 305 is the icon left showing.
     ''' </summary>
     Private Sub tmrAniRete_Tick(sender As Object, e As EventArgs) Handles tmrAniRete.Tick
-        Static iFrame As Integer = 305
+        Static iFrame As Integer = enmStatusBarToolsID.sbtid_Rete_Ani_Connesso_0
 
         iFrame += 1
-        If iFrame > 308 Then
-            iFrame = 305
+        If iFrame > enmStatusBarToolsID.sbtid_Rete_Ani_Connesso_3 Then
+            iFrame = enmStatusBarToolsID.sbtid_Rete_Ani_Connesso_0
             tmrAniRete.Enabled = False
         End If
 

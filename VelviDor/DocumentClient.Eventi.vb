@@ -401,8 +401,8 @@ Partial Public Class DocumentClient
             AggiornaIconaNotifica(True)
 
             ShowBaloonTip(pDsLocalize.GetDescription(enmBaloonTips.bt_Connesso, {NomeServer}), ToolTipIcon.Info)
-            xcbMain.StatusBar.FindPane(11104).Text = Porta
-            xcbMain.StatusBar.FindPane(11107).Text = NomeServer
+            xcbMain.StatusBar.FindPane(enmStatusBarPanesID.sbpid_Porta).Text = Porta
+            xcbMain.StatusBar.FindPane(enmStatusBarPanesID.sbpid_NomeServer).Text = NomeServer
             AggiornaMessaggio(enmStatusBarMessagesID.sbmid_Pronto)
 
         Else

@@ -123,7 +123,7 @@ Partial Public Class DocumentClient
                 With AddButton(.Controls, ModCommandBar.enmToolsID.tid_VelviDor_Opzioni_Dc, True, XTPButtonStyle.xtpButtonAutomatic, False, True)
                     ' This overrides the button's icon by id. The id must be among the icons
                     ' copied from ximTB.
-                    .IconId = 11002
+                    .IconId = ModCommandBar.enmToolsID.tid_VelviDor_Opzioni_Hds
                 End With
                 '
                 AddButton(.Controls, ModCommandBar.enmToolsID.tid_Strumenti_VelviDor_MinimizzaInTray, True, XTPButtonStyle.xtpButtonAutomatic, False, True)
@@ -172,7 +172,7 @@ Partial Public Class DocumentClient
             '
             With .KeyBindings
                 ' Refresh
-                .Add(0, 116, 5106)
+                .Add(ModCommandBar.enmShortCutKeyFunction.None, Keys.F5, ModCommandBar.enmToolsID.tid_Elenco_Aggiorna)
             End With
             '
             With .StatusBar
@@ -186,7 +186,7 @@ Partial Public Class DocumentClient
             End With
             '
             msbpRicezione = ModCommandBar.AddPane(.StatusBar, ModCommandBar.enmStatusBarPanesID.sbpid_Rete_Ricezione, 22, XTPTextAlignment.xtpAlignLeft, XTPStatusPaneStyle.xtpStatusPaneNoBorders)
-            msbpRicezione.IconIndex = 300
+            msbpRicezione.IconIndex = ModCommandBar.enmStatusBarToolsID.sbtid_Rete_Attivita_Disconnesso
             ' With width 0 and the stretch style, this pane fills whatever the fixed-width
             ' panes leave.
             msbpMessaggi = ModCommandBar.AddPane(.StatusBar, ModCommandBar.enmStatusBarPanesID.sbpid_Idle, 0, XTPTextAlignment.xtpAlignLeft, XTPStatusPaneStyle.xtpStatusPaneStretch Or XTPStatusPaneStyle.xtpStatusPaneNoBorders)
@@ -226,16 +226,16 @@ Partial Public Class DocumentClient
             '
             .PanelPaintManager.SetIconSize(24, 24)
             '
-            mpProprieta = .CreatePane(5003, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, Nothing)
-            mpCorpo = .CreatePane(5004, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, mpProprieta)
+            mpProprieta = .CreatePane(ModDockingPaneControl.enmPanesID.pid_Proprieta, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, Nothing)
+            mpCorpo = .CreatePane(ModDockingPaneControl.enmPanesID.pid_Corpo, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, mpProprieta)
             ' AttachTo turns the new pane into a tab of mpProprieta instead of a separately
             ' docked pane.
             mpCorpo.AttachTo(mpProprieta)
-            mpScript = .CreatePane(5005, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, mpCorpo)
+            mpScript = .CreatePane(ModDockingPaneControl.enmPanesID.pid_Script, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockRight, mpCorpo)
             ' mpScript is created beside mpCorpo but attached to mpProprieta, so all three
             ' panes end up as tabs of one container on the right.
             mpScript.AttachTo(mpProprieta)
-            mpWebUpdate = .CreatePane(5012, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockBottom, Nothing)
+            mpWebUpdate = .CreatePane(ModDockingPaneControl.enmPanesID.pid_WebUpdate, 210, 140, XtremeDockingPane.DockingDirection.xtpPaneDockBottom, Nothing)
             ' Hidden puts Properties and Body into auto-hide, while Script is left docked.
             mpProprieta.Hidden = True
             mpCorpo.Hidden = True

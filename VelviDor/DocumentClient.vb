@@ -218,7 +218,7 @@ Partial Public Class DocumentClient
         ShowBaloonTip(pDsLocalize.GetDescription(enmBaloonTips.bt_Connesso, payloadWelcome.NomeServer), ToolTipIcon.Info)
 
         ' Impostiamo direttamente il nome del server,  inviatoci dallo stesso DocServer 
-        xcbMain.StatusBar.FindPane(11107).Text = payloadWelcome.NomeServer
+        xcbMain.StatusBar.FindPane(modCommandBar.enmStatusBarPanesID.sbpid_NomeServer).Text = payloadWelcome.NomeServer
         AggiornaMessaggio(modCommandBar.enmStatusBarMessagesID.sbmid_Pronto)
 
     End Sub
