@@ -510,7 +510,7 @@ Partial Public Class DocumentClient
                     Return
                 End If
 
-                ' 4. LOGICA DI RICERCA DINAMICA
+                ' LOGICA DI RICERCA DINAMICA
                 Dim searchCriteria = currentText.Trim().ToLower()
 
                 ' An empty criteria restores every server in its original order, not sorted.
@@ -531,7 +531,7 @@ Partial Public Class DocumentClient
                     .ThenBy(Function(url) url) _
                     .ToList()
 
-                ' 5. AGGIORNAMENTO UI: Ripopolare il controllo con l'ordinamento
+                ' AGGIORNAMENTO UI: Ripopolare il controllo con l'ordinamento
                 cbcCombo.Clear()
                 For Each fullUrl In filteredAndSortedUrls
                     cbcCombo.AddItem(fullUrl)

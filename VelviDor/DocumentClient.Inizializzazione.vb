@@ -108,7 +108,7 @@ Partial Public Class DocumentClient
                     .DropDownListStyle = True
                     .ThemedItems = True
                     .EditHint = "[" & pDsLocalize.GetEditHint(ModCommandBar.enmToolsID.tid_VelviDor_Combo_DcNetServers) & "]"
-                    ' The combo starts hidden, and nothing in this method shows it.
+                    ' The combo starts hidden; it is shown once a server list loads below.
                     .Visible = False
                 End With
                 '
