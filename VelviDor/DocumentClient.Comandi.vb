@@ -245,12 +245,12 @@ Partial Public Class DocumentClient
             .Size = New Size(e.right - e.left, e.bottom - e.top)
 
             ' Both report controls fill the same client area of the tab; the tab handler keeps
-            ' only one visible. CInt rounds to the nearest integer, with halves going to even.
-            xrpDocumenti.Location = New Point(CInt(.ClientLeft), CInt(.ClientTop))
-            xrpDocumenti.Size = New Size(CInt(.ClientWidth), CInt(.ClientHeight))
+            ' only one visible.
+            xrpDocumenti.Location = New Point(.ClientLeft, .ClientTop)
+            xrpDocumenti.Size = New Size(.ClientWidth, .ClientHeight)
 
-            xrpFileHdsRemoti.Location = New Point(CInt(.ClientLeft), CInt(.ClientTop))
-            xrpFileHdsRemoti.Size = New Size(CInt(.ClientWidth), CInt(.ClientHeight))
+            xrpFileHdsRemoti.Location = New Point(.ClientLeft, .ClientTop)
+            xrpFileHdsRemoti.Size = New Size(.ClientWidth, .ClientHeight)
 
             xrpDocumenti.Refresh()
             xrpFileHdsRemoti.Refresh()

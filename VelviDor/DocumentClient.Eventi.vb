@@ -202,7 +202,7 @@ Partial Public Class DocumentClient
 
         ' Disconnect is called only on a live SignalR connection.
         If Me.mSignalRManager.Connected Then
-            pDsLog.EventoLog(String.Format("DocumentClient_FormClosing> SignalR disconnect"))
+            pDsLog.EventoLog("DocumentClient_FormClosing> SignalR disconnect")
             Me.mSignalRManager.Disconnect()
         End If
 

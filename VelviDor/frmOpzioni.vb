@@ -274,7 +274,7 @@ Public Class frmOpzioni
                 If newValue = String.Empty Then Return True
                 ' A path beginning with two backslashes is a network share and is always rejected
                 ' here, even if it exists. An empty value is accepted.
-                If newValue.Length >= 2 AndAlso newValue.ToString.Substring(0, 2) = "\\" Then
+                If newValue.Length >= 2 AndAlso newValue.Substring(0, 2) = "\\" Then
                     MessageBox.Show(pDsLocalize.GetString(DsLocalize.DsLocalizeCommonError.dslcme_PercorsoLocaleObbligatorio), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     blnErrore = True
                 Else

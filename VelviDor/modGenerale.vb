@@ -115,7 +115,6 @@ Module modGenerale
     Public Function LocalIp() As String
         Dim mosq As New ManagementObjectSearcher("Select IPAddress From Win32_NetworkAdapterConfiguration")
         Dim moc As ManagementObjectCollection = mosq.Get()
-        Dim strIp As String = String.Empty
 
         ' Returns the first address of the first adapter that has one, which may be IPv4 or IPv6
         ' depending on the order WMI lists adapters in. Returns an empty string when no adapter
@@ -125,13 +124,12 @@ Module modGenerale
                 Return CType(mo("IPAddress"), String())(0)
             End If
         Next
-        Return strIp
+        Return String.Empty
     End Function
 
     Public Function MacAddress(ByVal Ip As String) As String
         Dim mosq As New ManagementObjectSearcher("Select IPAddress, MacAddress From Win32_NetworkAdapterConfiguration")
         Dim moc As ManagementObjectCollection = mosq.Get()
-        Dim strMac As String = String.Empty
 
         For Each mo As ManagementObject In moc
             If Not mo("IPAddress") Is Nothing Then
@@ -142,7 +140,7 @@ Module modGenerale
                 End If
             End If
         Next
-        Return strMac
+        Return String.Empty
     End Function
 
     Public Function IsStandalone() As Boolean
@@ -201,7 +199,7 @@ Module modActivatePreviousInstance
         ' The cache is named after the assembly, so every copy of the same executable reads the
         ' same slot. IntPtr.Zero means no handle was published, and nothing is done.
         Using cache As New MemoryMappedCache.Cache(My.Application.Info.AssemblyName)
-            hWnd = CType(cache.Contents("MainWindowHandle"), IntPtr)
+            hWnd = cache.Contents("MainWindowHandle")
         End Using
 
         If hWnd <> IntPtr.Zero Then
