@@ -1,7 +1,6 @@
 Imports FenroDor
 Imports FenroDor.TcpUdt
 Imports System.Drawing.Imaging
-Imports VelviDor.Printing
 Imports VelviDor.TCP
 Imports System.IO
 Imports System.IO.Compression

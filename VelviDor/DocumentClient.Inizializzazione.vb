@@ -1,4 +1,3 @@
-Imports VelviDor.ModEnum
 Imports XtremeCommandBars
 Imports XtremeCommandBars.XTPCommandBarAnimation
 Imports XtremeDockingPane.XTPDockingPaneAnimationType
@@ -12,8 +11,6 @@ Imports XtremeReportControl.XTPColumnIconAlignment
 Imports XtremeReportControl.XTPItemMetricsMask
 Imports VelviDor.ModGenerale
 Imports System.IO
-Imports DSNetDocumentiLib
-Imports AlertPopup
 Imports Newtonsoft.Json
 Imports System.Security.Policy
 

@@ -28,8 +28,6 @@ Imports VelviDor.SignalR
 Imports VelviDor.SignalR.Models
 Imports VelviDor.SignalR.Payloads
 Imports VelviDor.TCP
-Imports FenroDor.Utenti
-Imports VelviDor.IPC
 Imports DsSettings = VelviDor.My
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>

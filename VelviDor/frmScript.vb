@@ -4,11 +4,6 @@ Option Strict Off
 Imports VB = Microsoft.VisualBasic
 Imports FenroDor.Log
 Imports FenroDor.Localize
-Imports FenroDor.Settings
-Imports FenroDor.AnteprimaNET
-Imports FenroDor.Utility
-Imports DsDocumentale.OCR
-Imports FenroDor.SignalR
 
 Imports System.Drawing.Imaging
 Imports System.IO

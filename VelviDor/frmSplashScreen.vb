@@ -6,8 +6,6 @@ Imports System.Globalization
 Imports VB = Microsoft.VisualBasic
 Imports FenroDor.Log
 Imports FenroDor.Localize
-Imports FenroDor.Settings
-Imports FenroDor.Utility
 
 Imports System.Drawing
 
