@@ -109,17 +109,17 @@ Public Class frmOpzioni
 
             ' The HKCU Run key is opened writable (created where it is missing). Autostart is a value named after the
             ' application title, holding the executable path.
-            Dim mKeyParent As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+            Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
             If .EseguiConAvvioWindows Then
-                mKeyParent.SetValue(My.Application.Info.Title, System.Windows.Forms.Application.ExecutablePath)
+                regKey.SetValue(My.Application.Info.Title, System.Windows.Forms.Application.ExecutablePath)
             Else
                 ' DeleteValue throws if the value does not exist, so it is only called when an
                 ' entry is present.
-                If (mKeyParent.GetValue(My.Application.Info.Title) IsNot Nothing) Then
-                    mKeyParent.DeleteValue(My.Application.Info.Title)
+                If (regKey.GetValue(My.Application.Info.Title) IsNot Nothing) Then
+                    regKey.DeleteValue(My.Application.Info.Title)
                 End If
             End If
-            mKeyParent.Close()
+            regKey.Close()
 
         End With
     End Sub

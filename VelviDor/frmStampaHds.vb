@@ -262,7 +262,7 @@ Public Class frmStampaHds
                 ' Clearing first lets Ripristina rebuild the grid without duplicating items.
                 .Categories.Clear()
                 .VariableItemsHeight = True
-                Dim bln As Boolean
+                Dim blnStampanteScelta As Boolean
                 Dim prpCat As XtremePropertyGrid.PropertyGridItem = AddCategory(AxPropertyGrid, enmDcPrintHdsPropertyCategories.dcphpc_ProprietaDiStampa)
                 ' The single category stays open because the user cannot collapse it.
                 prpCat.Expandable = False
@@ -276,11 +276,11 @@ Public Class frmStampaHds
                     mstrStampanteDocumento = String.Empty
                 End If
                 AggiungiListaStampanti(mstrStampanteDocumento, Val(m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Numero", "")).ToString("000"))
-                ' The printer item's Value is the list position plus one, so bln is True when an
+                ' The printer item's Value is the list position plus one, so blnStampanteScelta is True when an
                 ' entry of the list is selected.
-                bln = (Integer.Parse(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value.ToString()) - 1) >= 0
+                blnStampanteScelta = (Integer.Parse(GetProperty(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Stampante).Value.ToString()) - 1) >= 0
                 'Aggiungo il vassoio di stampa
-                If blnAlimentazioneDiversa = False AndAlso bln <> False Then
+                If blnAlimentazioneDiversa = False AndAlso blnStampanteScelta <> False Then
                     Dim strAlimentazione As String = m_DsFileIni.ReadIniString(mstrFilesHds(0), "Stampa", "Alimentazione", "")
 
                     Dim prpItem As XtremePropertyGrid.PropertyGridItem = AddPropertyEnum(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Vassoio, String.Empty)
@@ -361,9 +361,9 @@ Public Class frmStampaHds
 					intLanguage = enmDcPrintHdsLingua.dcphl_Default
                 End If
                 AddPropertyList(AxPropertyGrid, enmDcPrintHdsPropertyProperties.dcphpp_Lingua, intLanguage)
-                ' Printer capabilities are read from the document's printer only when bln holds.
+                ' Printer capabilities are read from the document's printer only when blnStampanteScelta holds.
                 ' Otherwise they are read with an empty printer name.
-                If bln Then
+                If blnStampanteScelta Then
                     ConfiguraProprietaStampante(mstrStampanteDocumento)
                 Else
                     ConfiguraProprietaStampante(String.Empty)
