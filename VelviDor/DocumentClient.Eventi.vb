@@ -75,7 +75,7 @@ Partial Public Class DocumentClient
 
         If lvMicrosoftPdf IsNot Nothing Then
             ' True only when the configured PDF printer exists and prints to the PORTPROMPT: port.
-            ' It stays False otherwise and is passed to every preview form.
+            ' It stays False otherwise.
             mMsPrintToPdf = lvMicrosoftPdf.QueuePort.Name = "PORTPROMPT:"
         End If
 
