@@ -35,7 +35,7 @@ Namespace XtremeReportControl
         xtpReportGridSolid = 1
     End Enum
 
-    ' The enums below are only imported by the program (DocumentClient.3.vb); none of their members is used.
+    ' The enums below are only imported by the program (DocumentClient.Inizializzazione.vb); none of their members is used.
     Public Enum XTPReportGridLines
         xtpReportGridLinesNone = 0
     End Enum
