@@ -568,7 +568,7 @@ Public Class DsLocalize
             attributes = DirectCast( _
                 fi.GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
             If (attributes.Length > 0) Then
-                Return CType(attributes(0), DescriptionAttribute).Description
+                Return attributes(0).Description
             Else
                 Return GetString(value, arg)
             End If
@@ -589,7 +589,7 @@ Public Class DsLocalize
             attributes = DirectCast( _
                 fi.GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
             If (attributes.Length > 0) Then
-                Return CType(attributes(0), DescriptionAttribute).Description
+                Return attributes(0).Description
             Else
                 Return GetString(value, arg)
             End If
@@ -610,7 +610,7 @@ Public Class DsLocalize
             attributes = DirectCast( _
                 fi.GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
             If (attributes.Length > 0) Then
-                Return CType(attributes(0), DescriptionAttribute).Description
+                Return attributes(0).Description
             Else
                 Return GetString(value, arg)
             End If
@@ -630,7 +630,7 @@ Public Class DsLocalize
             attributes = DirectCast( _
                 fi.GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
             If (attributes.Length > 0) Then
-                Return CType(attributes(0), DescriptionAttribute).Description
+                Return attributes(0).Description
             Else
                 Return GetString(value, arg)
             End If
