@@ -3,7 +3,7 @@ Imports System.ComponentModel
 
 ''' <summary>
 ''' Looks up texts by key in the Localize resources and icons in the Graphic resources. Every lookup
-''' falls back to a DescriptionAttribute or to the key itself instead of failing.
+''' falls back to a DescriptionAttribute or to the key itself, but an enum number with no member throws.
 ''' </summary>
 Public Class DsLocalize
 
@@ -292,8 +292,8 @@ Public Class DsLocalize
 
     ''' <summary>
     ''' Order for other enums: the "_Description" key, then the plain text through GetString. The
-    ''' Catch only runs when the resource set is unavailable, and it reads DescriptionAttribute
-    ''' directly.
+    ''' Catch runs when the resource set is unavailable or GetString throws, and it reads
+    ''' DescriptionAttribute directly.
     ''' </summary>
     Function GetDescription(ByVal value As [Enum], ByVal ParamArray arg() As String) As String
         Try
